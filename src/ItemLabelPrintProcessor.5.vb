@@ -1042,14 +1042,14 @@ Partial Public Class ItemLabelPrintProcessor
             row("cvs_hanbetsu_cd").ToString.Trim <> "6" Then    'コンビニ判別コードが"配達局留"であれば、コンビニ関する処理は実行しない
 
             'コンビニ取扱事業者
-            If CvsBusinessTable Is Nothing Then
-                ' The table is loaded once and kept in CvsBusinessTable for later rows.
-                CvsBusinessTable = SettingMaster.GetCodeList("78") 'コンビニサービス取扱事業者コード
+            If m_CvsGyosya Is Nothing Then
+                ' The table is loaded once and kept in m_CvsGyosya for later rows.
+                m_CvsGyosya = SettingMaster.GetCodeList("78") 'コンビニサービス取扱事業者コード
             End If
             ' Only the first matching entry is used, and its CONSTANT02 is the printed name. No
             ' match prints empty. row("cvs_gyosya_cd") is called late-bound, so it must hold a
             ' string.
-            Dim row_CvsGyosya As DataRow() = CvsBusinessTable.Select("CONSTANT01 = '" & row("cvs_gyosya_cd").trim & "'")
+            Dim row_CvsGyosya As DataRow() = m_CvsGyosya.Select("CONSTANT01 = '" & row("cvs_gyosya_cd").trim & "'")
 
             If row_CvsGyosya.Length > 0 Then
                 printrow("cvs_gyosya_nm") = DBHelper.GetString(row_CvsGyosya(0).Item("CONSTANT02")).Trim

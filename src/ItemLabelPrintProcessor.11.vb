@@ -1,21 +1,17 @@
 Imports jp.pelrora.LabelPrintClient.DpcPlanTransaction
 Imports System.Data.DataTable
 Imports System.Data.DataRow
-Imports renbefen.pelrora.LabelPrintClient.Z01I01V01
-Imports renbefen.pelrora.LabelPrintClient.Z01I01V01.Utility
-Imports renbefen.pelrora.LabelPrintClient.Z01I01V01.Configuration
-Imports renbefen.pelrora.LabelPrintClient.l01P01V01
+Imports jp.pelrora.LabelPrintClient.Z01I01V01
+Imports jp.pelrora.LabelPrintClient.Z01I01V01.Utility
+Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
+Imports jp.pelrora.LabelPrintClient.l01P01V01
 Imports System.Collections.Generic
 Imports System.Collections.ObjectModel
 
-Namespace Global.renbefen.pelrora.LabelPrintClient.DpcPlanTransaction
 Partial Public Class ItemLabelPrintProcessor
 
 #Region "プライベート変数"
 
-    Private Shared ReadOnly _BreakCheckColumnArray As ReadOnlyCollection(Of String)
-    Private Shared _JuryoshoKeyTable As DataTable
-    Private Shared _JuryoshoSortTable As DataTable
 
 #End Region
 
@@ -394,4 +390,3 @@ Partial Public Class ItemLabelPrintProcessor
 #End Region
 
 End Class
-End Namespace

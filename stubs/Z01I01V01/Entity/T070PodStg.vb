@@ -1,0 +1,10 @@
+' SKELETON (to be replaced): stands in for jp.pelrora.LabelPrintClient.Z01I01V01.Entity.T070PodStg.
+Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Entity
+
+    Public Class T070PodStg
+        Public Shared Function GetPodStgList() As DataTable
+            Throw New NotImplementedException()
+        End Function
+    End Class
+
+End Namespace

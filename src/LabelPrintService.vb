@@ -1449,7 +1449,7 @@ Public Class LabelPrintService
     End Function
 
     Public Function print(ByVal isPrint As Boolean, ByVal setting As ReportPrinterSetting, ByVal isRealTime As Boolean) As Boolean
-        Return print(isPrint, setting, isRealTime, String.Empty, 20, False, False, 0)
+        Return print(isPrint, setting, isRealTime, "20", 20, False, False, 0)
     End Function
 
     Public Function print(ByVal isPrint As Boolean, ByVal setting As ReportPrinterSetting, ByVal isRealTime As Boolean, ByVal tsuisekiNoFormat As String, ByVal tsuisekiNoLength As Integer, ByVal printJuryosho As Boolean, ByVal printCustomerBarcode As Boolean, ByVal printPhase As Integer) As Boolean

@@ -100,7 +100,9 @@ Friend Class PrintTestForm
 
         Dim service As New LabelPrintService(accessor)
 
-        service.print(False, Nothing, False)
+        If service.print(False, Nothing, False) AndAlso service._report IsNot Nothing Then
+            PrintPreviewForm.ShowViewer(service._report)
+        End If
     End Sub
 
 End Class

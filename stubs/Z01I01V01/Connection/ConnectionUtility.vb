@@ -1,9 +1,10 @@
-' SKELETON (to be replaced): stands in for jp.pelrora.LabelPrintClient.Z01I01V01.Connection.ConnectionUtility.
+' Stands in for jp.pelrora.LabelPrintClient.Z01I01V01.Connection.ConnectionUtility (outside framework):
+' gives a database connection of its own, which the caller disposes.
 Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Connection
 
     Public Class ConnectionUtility
         Public Shared Function GetDataAccessAlone() As Global.Byd.Connection.DataAccess
-            Throw New NotImplementedException()
+            Return Global.Byd.Connection.DataAccess.Open()
         End Function
     End Class
 

@@ -65,7 +65,7 @@ Namespace Global.Byd.Connection
             Bind(name, value.ToString("yyyy/MM/dd HH:mm:ss"))
         End Sub
 
-        Private Sub Bind(name As String, value As Object)
+        Friend Sub Bind(name As String, value As Object)
             Dim key = ":" & name
             If _command.Parameters.Contains(key) Then
                 _command.Parameters(key).Value = value

@@ -1,4 +1,4 @@
-' SKELETON (to be replaced): stands in for jp.pelrora.LabelPrintClient.Z01I01V01.Controls.CheckBoxEx.
+' Stands in for jp.pelrora.LabelPrintClient.Z01I01V01.Controls.CheckBoxEx (outside framework): a check box whose Value is its checked state.
 Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Controls
 
     Public Class CheckBoxEx
@@ -12,7 +12,15 @@ Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Controls
         Public Property CanCustomilze As Boolean
         Public Property Group As Short
         Public Property GuideText As String
+        ''' <summary>The checked state (Boolean).</summary>
         Public Property Value As Object
+            Get
+                Return Checked
+            End Get
+            Set(value As Object)
+                Checked = value IsNot Nothing AndAlso CBool(value)
+            End Set
+        End Property
     End Class
 
 End Namespace

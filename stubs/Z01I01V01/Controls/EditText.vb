@@ -1,4 +1,4 @@
-' SKELETON (to be replaced): stands in for jp.pelrora.LabelPrintClient.Z01I01V01.Controls.EditText.
+' Stands in for jp.pelrora.LabelPrintClient.Z01I01V01.Controls.EditText (outside framework): the input box of the forms (an EditBase with the Designer's settings).
 Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Controls
 
     Public Class EditText
@@ -11,7 +11,6 @@ Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Controls
         Public Property Group As Short
         Public Property HighLightText As Boolean
         Public Property LinkLabelControl As Object
-        Public Property Value As Object
     End Class
 
 End Namespace

@@ -1,9 +1,9 @@
-' SKELETON (to be replaced): stands in for jp.pelrora.LabelPrintClient.Z01I01V01.Controls.FunctionButton.
+' Stands in for jp.pelrora.LabelPrintClient.Z01I01V01.Controls.FunctionButton (outside framework): a command button of the forms.
 Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Controls
 
     Public Class FunctionButton
         Inherits System.Windows.Forms.Button
-        Implements IControlEx
+        Implements IControlEx, System.ComponentModel.ISupportInitialize
         Public ReadOnly Property Id As String Implements IControlEx.Id
             Get
                 Return Name
@@ -16,6 +16,11 @@ Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Controls
         Public Property Method As String
         Public Property Parameter As String
         Public Property Value As Object
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
     End Class
 
 End Namespace

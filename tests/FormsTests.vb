@@ -1,0 +1,41 @@
+Imports jp.pelrora.LabelPrintClient.DpcPlanTransaction
+Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
+
+''' <summary>The framework's forms as the program uses them (run under Xvfb).</summary>
+<Collection("Forms")>
+Public Class FormsTests
+
+    <Fact>
+    Public Sub GetSkipLabels_OffersPositionsOneToN_AndReturnsTheChosenKeyOnOk()
+        Using form As New StartPositionForm
+            Dim offered As New List(Of String)
+            DialogDriver.WhenShown(Of StartPositionForm)(
+                Sub(f)
+                    For Each item In f.cmbSkipLabels.Items
+                        offered.Add(f.cmbSkipLabels.GetItemText(item))
+                    Next
+                    f.cmbSkipLabels.SelectedIndex = 3
+                    f.cmdOk.PerformClick()
+                End Sub)
+
+            Dim result As Integer = form.GetSkipLabels(5, 1)
+
+            Assert.Equal({"1", "2", "3", "4", "5"}, offered)
+            Assert.Equal(3, result)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GetSkipLabels_ReturnsTheCallersValueOnCancel()
+        Using form As New StartPositionForm
+            DialogDriver.WhenShown(Of StartPositionForm)(
+                Sub(f)
+                    f.cmbSkipLabels.SelectedIndex = 4
+                    f.cmdCancel.PerformClick()
+                End Sub)
+
+            Assert.Equal(2, form.GetSkipLabels(6, 2))
+        End Using
+    End Sub
+
+End Class

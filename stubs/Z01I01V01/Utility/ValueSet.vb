@@ -1,18 +1,19 @@
-' SKELETON (to be replaced): stands in for jp.pelrora.LabelPrintClient.Z01I01V01.Utility.ValueSet.
+' Stands in for jp.pelrora.LabelPrintClient.Z01I01V01.Utility.ValueSet (outside framework): a plain pair or triple of values.
 Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Utility
 
-    Public Class ValueSet (Of T1, T2)
+    Public Class ValueSet(Of T1, T2)
         Public Property Item1 As T1
         Public Property Item2 As T2
         Public Sub New(item1 As T1, item2 As T2)
+            Me.Item1 = item1
+            Me.Item2 = item2
         End Sub
     End Class
-    Public Class ValueSet (Of T1, T2, T3)
+
+    Public Class ValueSet(Of T1, T2, T3)
         Public Property Item1 As T1
         Public Property Item2 As T2
         Public Property Item3 As T3
-        Public Sub New()
-        End Sub
     End Class
 
 End Namespace

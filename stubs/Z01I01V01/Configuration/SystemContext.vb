@@ -71,6 +71,10 @@ Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
         Public Property MessageFile As String = String.Empty
         Public Property LogFile As String = String.Empty
         Public Property SpoolFolder As String = String.Empty
+        ''' <summary>The tracking-number center stand-in's own SQLite file.</summary>
+        Public Property CenterStore As String = "Center\center.db"
+        ''' <summary>How many numbers the center stand-in grants per range.</summary>
+        Public Property CenterRangeSize As Integer = 100
         <XmlArrayItem("Printer")>
         Public Property Printers As New List(Of PrinterInfo)
     End Class

@@ -28,9 +28,11 @@ Namespace Global.Byd.Connection
             _connection = New SqliteConnection("Data Source=" & path)
             _connection.Open()
             If create Then
-                Using command = _connection.CreateCommand()
+                Using transaction = _connection.BeginTransaction(), command = _connection.CreateCommand()
+                    command.Transaction = transaction
                     command.CommandText = File.ReadAllText(SystemContext.GetPath(SystemContext.SysInfo.SchemaFile))
                     command.ExecuteNonQuery()
+                    transaction.Commit()
                 End Using
             End If
         End Sub

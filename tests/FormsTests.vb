@@ -38,4 +38,22 @@ Public Class FormsTests
         End Using
     End Sub
 
+    <Theory>
+    <InlineData("")>
+    <InlineData("   ")>
+    Public Sub PrintTest_BlankMemberId_ShowsTheRequiredMessageAndStops(memberId As String)
+        SystemContext.Initialize()
+        SystemContext.ComMemberID = "M-BEFORE"
+        Using form As New PrintTestForm, driver As New DialogDriver
+            form.Show()
+            form.Controls("ComMemberIDText").Text = memberId
+            form.Controls("LoginUserIDText").Text = "U0001"
+
+            DirectCast(form.Controls("TestDataCreateCommand"), Button).PerformClick()
+
+            Assert.Equal({"会員IDを入力してください。"}, driver.Messages)
+            Assert.Equal("M-BEFORE", SystemContext.ComMemberID)
+        End Using
+    End Sub
+
 End Class

@@ -29,7 +29,8 @@ Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01
         ''' <summary>Shows the progress text at once (the job runs on this window's thread).</summary>
         Public Sub SetMessage(message As String)
             m_Message.Text = message
-            m_Message.Refresh()
+            Refresh()
+            Application.DoEvents()
         End Sub
 
         ''' <summary>Shows the window modally while the job runs; an exception of the job is thrown here.</summary>
@@ -41,7 +42,11 @@ Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01
 
         Protected Overrides Sub OnShown(e As EventArgs)
             MyBase.OnShown(e)
-            Refresh()
+            BeginInvoke(New MethodInvoker(AddressOf Run))
+        End Sub
+
+        ' Runs after the window is drawn, on its thread, so the job's message boxes work.
+        Private Sub Run()
             Try
                 m_Owner.ProcessWithWaitingForm(Me, m_Switch)
             Catch ex As Exception

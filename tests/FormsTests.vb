@@ -2,7 +2,6 @@ Imports jp.pelrora.LabelPrintClient.DpcPlanTransaction
 Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
 
 ''' <summary>The framework's forms as the program uses them (run under Xvfb).</summary>
-<Collection("Forms")>
 Public Class FormsTests
 
     <Fact>

@@ -2,7 +2,6 @@ Imports jp.pelrora.LabelPrintClient.DpcPlanTransaction
 Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
 
 ''' <summary>The framework's forms as the program uses them (run under Xvfb).</summary>
-<Collection("Forms")>
 Public Class FormsTests
 
     <Fact>
@@ -35,6 +34,24 @@ Public Class FormsTests
                 End Sub)
 
             Assert.Equal(2, form.GetSkipLabels(6, 2))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("")>
+    <InlineData("   ")>
+    Public Sub PrintTest_BlankMemberId_ShowsTheRequiredMessageAndStops(memberId As String)
+        SystemContext.Initialize()
+        SystemContext.ComMemberID = "M-BEFORE"
+        Using form As New PrintTestForm, driver As New DialogDriver
+            form.Show()
+            form.Controls("ComMemberIDText").Text = memberId
+            form.Controls("LoginUserIDText").Text = "U0001"
+
+            DirectCast(form.Controls("TestDataCreateCommand"), Button).PerformClick()
+
+            Assert.Equal({"会員IDを入力してください。"}, driver.Messages)
+            Assert.Equal("M-BEFORE", SystemContext.ComMemberID)
         End Using
     End Sub
 

@@ -163,11 +163,11 @@ Public Class CustomReportBase
         '最後尾空飛ばし
         If Me.SkipLabels > 0 Then
             ' Counts down once per detail format. With SkipLabels = 3, the first three formats
-            ' take this path.
+            ' take this path, each leaving its label position blank without using up a record.
             Me.SkipLabels -= 1
             'Visibleプロパティの変更は、PageStart以外では反映されないので、1pageテンプレートを利用してPageStart以外で行う場合は、
             'LayoutActionプロパティを使用する (参考 http://www.datadynamics.us/activereports-how-can-the-visibility-of-sections-be-changed-in-runtime.html)
-            Me.LayoutAction = DataDynamics.ActiveReports.LayoutAction.NextRecord
+            Me.LayoutAction = DataDynamics.ActiveReports.LayoutAction.MoveLayout
         End If
     End Sub
 

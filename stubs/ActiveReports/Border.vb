@@ -1,8 +1,8 @@
-' SKELETON (to be replaced): stands in for DataDynamics.ActiveReports.Border.
+' Stands in for DataDynamics.ActiveReports.Border (outside framework): the border colour of a Shape.
 Namespace Global.DataDynamics.ActiveReports
 
     Public Class Border
-        Public Property Color As Global.System.Drawing.Color
+        Public Property Color As Color = Color.Black
     End Class
 
 End Namespace

@@ -1,4 +1,4 @@
-' SKELETON (to be replaced): stands in for DataDynamics.ActiveReports.Field.
+' Stands in for DataDynamics.ActiveReports.Field (outside framework): one data column, holding the current record's value.
 Namespace Global.DataDynamics.ActiveReports
 
     Public Class Field

@@ -1,14 +1,60 @@
-' SKELETON (to be replaced): stands in for DataDynamics.ActiveReports.Label.
+' Stands in for DataDynamics.ActiveReports.Label (outside framework): a text control (rpx AR.Label) with its alignment and colours.
 Namespace Global.DataDynamics.ActiveReports
 
     Public Class Label
         Inherits ARControl
-        Public Property Alignment As Global.DataDynamics.ActiveReports.TextAlignment
-        Public Property BackColor As Global.System.Drawing.Color
-        Public Property Font As Global.System.Drawing.Font
-        Public Property ForeColor As Global.System.Drawing.Color
-        Public Property Text As String
-        Public Property VerticalAlignment As Global.DataDynamics.ActiveReports.VerticalTextAlignment
+        Public Property Text As String = String.Empty
+
+        Public Property Font As Font
+            Get
+                Return TextFont
+            End Get
+            Set(value As Font)
+                TextFont = value
+            End Set
+        End Property
+
+        Public Property Alignment As TextAlignment
+            Get
+                Return TextAlign
+            End Get
+            Set(value As TextAlignment)
+                TextAlign = value
+            End Set
+        End Property
+
+        Public Property VerticalAlignment As VerticalTextAlignment
+            Get
+                Return VAlign
+            End Get
+            Set(value As VerticalTextAlignment)
+                VAlign = value
+            End Set
+        End Property
+
+        Public Property ForeColor As Color
+            Get
+                Return TextColor
+            End Get
+            Set(value As Color)
+                TextColor = value
+            End Set
+        End Property
+
+        Public Property BackColor As Color
+            Get
+                Return Fill
+            End Get
+            Set(value As Color)
+                Fill = value
+            End Set
+        End Property
+
+        Friend Overrides ReadOnly Property DrawnText As String
+            Get
+                Return Text
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -1,8 +1,9 @@
-' SKELETON (to be replaced): stands in for DataDynamics.ActiveReports.LineStyle.
+' Stands in for DataDynamics.ActiveReports.LineStyle (outside framework): a Shape's border style.
 Namespace Global.DataDynamics.ActiveReports
 
     Public Enum LineStyle
-        Transparent
+        Transparent = 0
+        Solid = 1
     End Enum
 
 End Namespace

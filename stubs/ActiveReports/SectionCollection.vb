@@ -1,10 +1,12 @@
-' SKELETON (to be replaced): stands in for DataDynamics.ActiveReports.SectionCollection.
+' Stands in for DataDynamics.ActiveReports.SectionCollection (outside framework): the report's sections in layout order.
 Namespace Global.DataDynamics.ActiveReports
 
     Public Class SectionCollection
-        Implements System.Collections.IEnumerable
+        Implements IEnumerable
+        Friend ReadOnly List As New List(Of Section)
+
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Throw New NotImplementedException()
+            Return List.GetEnumerator()
         End Function
     End Class
 

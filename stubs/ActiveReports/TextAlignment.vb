@@ -1,8 +1,11 @@
-' SKELETON (to be replaced): stands in for DataDynamics.ActiveReports.TextAlignment.
+' Stands in for DataDynamics.ActiveReports.TextAlignment (outside framework): horizontal text alignment.
 Namespace Global.DataDynamics.ActiveReports
 
     Public Enum TextAlignment
-        Center
+        Left = 0
+        Right = 1
+        Center = 2
+        Justify = 3
     End Enum
 
 End Namespace

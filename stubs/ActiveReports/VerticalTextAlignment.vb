@@ -1,8 +1,10 @@
-' SKELETON (to be replaced): stands in for DataDynamics.ActiveReports.VerticalTextAlignment.
+' Stands in for DataDynamics.ActiveReports.VerticalTextAlignment (outside framework): vertical text alignment.
 Namespace Global.DataDynamics.ActiveReports
 
     Public Enum VerticalTextAlignment
-        Middle
+        Top = 0
+        Middle = 1
+        Bottom = 2
     End Enum
 
 End Namespace

@@ -64,15 +64,15 @@ Namespace Global.DataDynamics.ActiveReports
             Return copy
         End Function
 
-        ''' <summary>Draws on a Graphics whose unit is the inch.</summary>
-        Friend Sub Draw(g As Graphics)
-            Dim r As New RectangleF(Left, Top, Width, Height)
+        ''' <summary>Draws on a Graphics in pixels of dpi to the inch.</summary>
+        Friend Sub Draw(g As Graphics, dpi As Single)
+            Dim r As New RectangleF(Left * dpi, Top * dpi, Width * dpi, Height * dpi)
             If Fill.A > 0 Then
                 Using b As New SolidBrush(Fill) : g.FillRectangle(b, r) : End Using
             End If
             If Img IsNot Nothing Then g.DrawImage(Img, r)
             If Outline.A > 0 Then
-                Using p As New Pen(Outline, 0.01F) : g.DrawRectangle(p, r.X, r.Y, r.Width, r.Height) : End Using
+                Using p As New Pen(Outline, 1.0F) : g.DrawRectangle(p, r.X, r.Y, r.Width, r.Height) : End Using
             End If
             If String.IsNullOrEmpty(DrawnText) Then Return
             Dim aligns As StringAlignment() = {StringAlignment.Near, StringAlignment.Far, StringAlignment.Center, StringAlignment.Near}

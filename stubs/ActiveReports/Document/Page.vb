@@ -16,10 +16,11 @@ Namespace Global.DataDynamics.ActiveReports.Document
             bmp.SetResolution(dpi, dpi)
             Using g As Graphics = Graphics.FromImage(bmp)
                 g.Clear(Color.White)
-                g.PageUnit = GraphicsUnit.Inch
+                g.InterpolationMode = Drawing.Drawing2D.InterpolationMode.NearestNeighbor
+                g.PixelOffsetMode = Drawing.Drawing2D.PixelOffsetMode.Half
                 g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
                 For Each c As ARControl In Controls
-                    c.Draw(g)
+                    c.Draw(g, dpi)
                 Next
             End Using
             Return bmp

@@ -1,4 +1,4 @@
-' Stands in for System.Drawing.Printing.PageSettings as the report's printer exposes it: the tray (paper source) to print from.
+' Stands in for the System.Drawing.Printing.PageSettings of DataDynamics.ActiveReports.Document.Printer (outside framework): the tray (paper source) to print from.
 Namespace Global.DataDynamics.ActiveReports.Document
 
     Public Class PageSettings

@@ -1,5 +1,5 @@
-' Stands in for System.Drawing.Printing.PrinterSettings as the report's printer exposes it (Mono finds no
-' printer here): the printers and their trays are the ones in Settings.XML (SystemContext.SysInfo.Printers).
+' Stands in for the System.Drawing.Printing.PrinterSettings of DataDynamics.ActiveReports.Document.Printer (outside
+' framework; Mono's finds no printer here): the printers and their trays are those of Settings.XML (SystemContext.SysInfo.Printers).
 Imports System.Drawing.Printing
 Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
 

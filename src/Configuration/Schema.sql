@@ -210,3 +210,21 @@ INSERT INTO T070TsuisekiNo VALUES ('M0001', '01', '01', '101', '10000000000', '1
     '', '20240101000000', '1', '0');
 INSERT INTO T070MemberTuisekiNoWaku VALUES ('M0001', '01', '01', '101', 1000);
 INSERT INTO T021ExciseRate VALUES ('20191001', '99991231', 10);
+
+-- outside services (center, receipts, Biz)
+-- T070DaibikiKbnMst: payment-routing codes per member and route (input_kbn, '71'/'72' for input_kbn 7 with
+-- syuka_renkei_kbn 1/2, '0' the member's default). T070YubinKyokuMst: post offices and the zips they deliver to.
+-- T070UketsuketenStg: the accepting and posting office of a PC (login_user_id '' for every user).
+-- T070JuryosyoNo: the last receipt / slip number per member and report.
+CREATE TABLE T070DaibikiKbnMst (
+    com_member_id TEXT, route_kbn TEXT, fpd_ent_cod TEXT, fpd_bes_cod TEXT, fpd_dep001_cod TEXT, fpd_dep002_cod TEXT,
+    fpd_LblPrtMemberPytMtdCod TEXT, fd_LbrCorCod TEXT, fd_LbrOBsCod TEXT, kamotsu_shohin_cd TEXT,
+    label_print_shohin_cd TEXT, PRIMARY KEY (com_member_id, route_kbn));
+CREATE TABLE T070YubinKyokuMst (kyoku_cd TEXT PRIMARY KEY, kyoku_nm TEXT, zip_from TEXT, zip_to TEXT);
+CREATE TABLE T070UketsuketenStg (
+    com_member_id TEXT, com_pc_id TEXT, login_user_id TEXT, uketsuke_kyoku_cd TEXT, sashidashi_kyoku_cd TEXT,
+    PRIMARY KEY (com_member_id, com_pc_id, login_user_id));
+CREATE TABLE T070JuryosyoNo (com_member_id TEXT, report_id TEXT, last_no INTEGER, PRIMARY KEY (com_member_id, report_id));
+INSERT INTO T070DaibikiKbnMst VALUES ('M0001', '0', '0001', '01', '001', '001', '1', '01', '001', '101', '00101');
+INSERT INTO T070YubinKyokuMst VALUES ('K0001', '中央郵便局', '1000000', '1099999'), ('K0002', '北郵便局', '1100000', '1299999');
+INSERT INTO T070UketsuketenStg VALUES ('M0001', '01', '', 'K0001', 'K0001');

@@ -9,10 +9,10 @@ Namespace Global.jp.pelrora.LabelPrintClient.CenterInterface
 
         ''' <summary>
         ''' For each request row (TsuisekiNoShikibetsuCD, KamotsuShohinCD) grants CenterRangeSize
-        ''' numbers starting after every number the center has granted or approved, records the
-        ''' grant in the center store and inserts the range into T070TsuisekiNo. The reply is in
-        ''' resultHash: ReturnCD "0000", or "0101" with ErrorInfo for a blank code.
-        ''' kamotsuInfoTable lists the granted ranges.
+        ''' numbers starting after the last range the center granted and the last range already in
+        ''' T070TsuisekiNo (for any member), past any number it approved by hand entry; records the grant
+        ''' in the center store and inserts the range into T070TsuisekiNo. The reply is in resultHash:
+        ''' ReturnCD "0000", or "0101" with ErrorInfo for a blank code. kamotsuInfoTable lists the ranges.
         ''' </summary>
         Public Function KamotsuRequest(requestTable As DataTable, ByRef kamotsuInfoTable As DataTable, ByRef resultCD As String, ByRef resultHash As Hashtable) As Boolean
             kamotsuInfoTable = New DataTable
@@ -30,10 +30,11 @@ Namespace Global.jp.pelrora.LabelPrintClient.CenterInterface
                 End If
                 Dim size As Integer = Math.Max(1, SystemContext.SysInfo.CenterRangeSize)
                 Dim now As Date = Date.Now
+                Dim delivered As Long = LastDelivered()
                 Dim first As Long = CenterStore.Run(
                     Function(connection)
                         Dim lastGranted As Object = CenterStore.Execute(connection, "select max(no_to) from center_grant")
-                        Dim start As Long = If(IsDBNull(lastGranted), CenterStore.FirstNumber, Convert.ToInt64(lastGranted) + 1)
+                        Dim start As Long = Math.Max(delivered + 1, If(IsDBNull(lastGranted), CenterStore.FirstNumber, Convert.ToInt64(lastGranted) + 1))
                         ' Numbers approved outside any grant (entered by hand) are not granted again.
                         Dim seen As Object = CenterStore.Execute(connection, "select max(base_no) from center_seen where base_no between @p0 and @p1", start, start + size - 1)
                         While Not IsDBNull(seen)
@@ -49,6 +50,15 @@ Namespace Global.jp.pelrora.LabelPrintClient.CenterInterface
             Next
             resultHash("ReturnCD") = resultCD
             Return True
+        End Function
+
+        ''' <summary>The last number of the ranges already in T070TsuisekiNo (for any member), which count as handed out.</summary>
+        Private Shared Function LastDelivered() As Long
+            Dim table As New DataTable
+            Using query As PreparedQuery = DataAccess.GetInstance().CreatePreparedQuery("select max(val(TsuisekiNoTo)) as last_no from T070TsuisekiNo")
+                query.Fill(table)
+            End Using
+            Return If(IsDBNull(table.Rows(0)("last_no")), 0L, Convert.ToInt64(table.Rows(0)("last_no")))
         End Function
 
         ''' <summary>Writes the granted range into the client's T070TsuisekiNo, where the caller looks for it.</summary>

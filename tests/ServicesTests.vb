@@ -1,0 +1,102 @@
+Imports System.IO
+Imports Byd.Connection
+Imports jp.pelrora.LabelPrintClient.CenterInterface
+Imports jp.pelrora.LabelPrintClient.DpcPlanTransaction
+Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
+
+''' <summary>The project's tracking-number code over the outside services: check digits, and LabelPrintService.setTsuisekiNo
+''' online, where the center grants ranges and checks numbers. Each test has a fresh database and a fresh center store.</summary>
+Public Class ServicesTests
+    Implements IDisposable
+
+    Public Sub New()
+        SystemContext.Initialize()
+        Dim name As String = Guid.NewGuid().ToString("N")
+        SystemContext.SysInfo.DatabaseFile = Path.Combine(Path.GetTempPath(), "services-" & name & ".db")
+        SystemContext.SysInfo.CenterStore = Path.Combine(Path.GetTempPath(), "center-" & name & ".db")
+        SystemContext.ComMemberID = "M0001"
+        SystemContext.LoginGroupID = "G01"
+        SystemContext.LoginUserID = "U0001"
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DataAccess.GetInstance().Dispose()
+        File.Delete(SystemContext.SysInfo.DatabaseFile)
+        File.Delete(SystemContext.SysInfo.CenterStore)
+    End Sub
+
+    <Theory>
+    <InlineData("0", 12345, 12345)>
+    <InlineData("7", 100, 1002)>
+    <InlineData("7", 10000000000, 100000000004)>
+    <InlineData("9", 100, 1001)>
+    <InlineData("103", 12, 121)>
+    <InlineData("103", 1234, 12340)>
+    <InlineData("1031", 12, 123)>
+    <InlineData("1031", 1234, 12348)>
+    Public Sub AddDigit_AppendsTheCheckDigitOfItsKind(kind As String, number As Long, expected As Long)
+        Assert.Equal(CDec(expected), ItemLabelPrintProcessor.AddDigit(number, kind))
+    End Sub
+
+    <Fact>
+    Public Sub AddDigit_RefusesAnUnknownKind()
+        Assert.Throws(Of ApplicationException)(Function() ItemLabelPrintProcessor.AddDigit(100, "5"))
+    End Sub
+
+    Private Shared Sub Execute(sql As String)
+        Using query = DataAccess.GetInstance().CreatePreparedQuery(sql)
+            query.ExecuteNoQuery()
+        End Using
+    End Sub
+
+    ''' <summary>Online (env_kbn 0) parcel rows (yubin_sbt 0: code type 01, product 101) without numbers.</summary>
+    Private Shared Function SetNumbers(count As Integer) As DataTable
+        Execute("update T070MemberDic set env_kbn = '0'")
+        Dim data As New DataTable
+        For Each column As String In {"kanri_no", "tsuiseki_no", "tsuiseki_no_ymd", "print_no", "yubin_sbt", "horei_sbt", "motochaku_sbt", "daibiki_sbt", "kakitome_security_sbt"}
+            data.Columns.Add(column)
+        Next
+        For i As Integer = 1 To count
+            data.Rows.Add("K" & i, Nothing, Nothing, "1100001", "0", "0", "0", "0", "0")
+        Next
+        Dim message As String = String.Empty
+        Assert.True(New LabelPrintService(DataAccess.GetInstance()).setTsuisekiNo(data, New TsuisekiNoInfo With {.DigitKind = "7"}, message), message)
+        Return data
+    End Function
+
+    Private Shared Function LiveRangeStarts() As String()
+        Return EntT070TsuisekiNo.selectTsuisekiNoWaku(DataAccess.GetInstance(), "01", "101", False).AsEnumerable().Select(Function(r) r("TsuisekiNoFrom").ToString()).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub SetTsuisekiNo_TakesNumbersFromTheRange()
+        Dim data = SetNumbers(2)
+        Assert.Equal({"100000000004", "100000000015"}, data.AsEnumerable().Select(Function(r) r("tsuiseki_no").ToString()).ToArray())
+        Assert.Equal({"10000000000"}, LiveRangeStarts())
+    End Sub
+
+    <Fact>
+    Public Sub SetTsuisekiNo_AsksTheCenterForARangeWhenNoneIsLeft()
+        Execute("update T070TsuisekiNo set tsuiseki_no_now = '10000001000'")
+        Dim data = SetNumbers(2)
+        ' The granted range follows the numbers already handed out.
+        Assert.Equal({"100000010003", "100000010014"}, data.AsEnumerable().Select(Function(r) r("tsuiseki_no").ToString()).ToArray())
+        Assert.Equal({"10000001000"}, LiveRangeStarts())
+    End Sub
+
+    <Fact>
+    Public Sub SetTsuisekiNo_ExhaustsTheRangeWhoseNumberTheCenterReportsUsed()
+        ' Another user has already used the first number of the range.
+        Dim used As New DataTable
+        For Each column As String In {"UserID", "TsuisekiNo", "yubin_sbt", "horei_sbt", "motochaku_sbt", "daibiki_sbt", "kakitome_security_sbt", "print_no"}
+            used.Columns.Add(column)
+        Next
+        used.Rows.Add("U0002", "100000000004", "0", "0", "0", "0", "0", "1100001")
+        Call New TsuisekiNoOverlapCheckReq().Request(used, Nothing, Nothing, New Hashtable)
+
+        Dim data = SetNumbers(1)
+        Assert.Equal("100000010003", data.Rows(0)("tsuiseki_no").ToString())
+        Assert.Equal({"10000001000"}, LiveRangeStarts())
+    End Sub
+
+End Class

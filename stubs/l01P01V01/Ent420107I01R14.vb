@@ -1,9 +1,9 @@
-' SKELETON (to be replaced): stands in for jp.pelrora.LabelPrintClient.l01P01V01.Ent420107I01R14.
+' Stands in for jp.pelrora.LabelPrintClient.l01P01V01.Ent420107I01R14 (outside receipt module): the next ID of report 420107I01R14 for a member.
 Namespace Global.jp.pelrora.LabelPrintClient.l01P01V01
 
     Public Class Ent420107I01R14
         Public Shared Function GetJURYOSYO_ID(comMemberID As String) As String
-            Throw New NotImplementedException()
+            Return Ent420107l01P01V01.NextId(comMemberID, "420107I01R14")
         End Function
     End Class
 

@@ -4,8 +4,8 @@ Imports jp.pelrora.LabelPrintClient.CenterInterface
 Imports jp.pelrora.LabelPrintClient.DpcPlanTransaction
 Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
 
-''' <summary>The project's tracking-number code over the outside services: check digits, and LabelPrintService.setTsuisekiNo
-''' online, where the center grants ranges and checks numbers. Each test has a fresh database and a fresh center store.</summary>
+''' <summary>The project's tracking-number and receipt code over the outside services: check digits, LabelPrintService.setTsuisekiNo
+''' online (the center grants ranges and checks numbers), the receipt list and slip. Each test has a fresh database, center store and spool.</summary>
 Public Class ServicesTests
     Implements IDisposable
 
@@ -14,6 +14,7 @@ Public Class ServicesTests
         Dim name As String = Guid.NewGuid().ToString("N")
         SystemContext.SysInfo.DatabaseFile = Path.Combine(Path.GetTempPath(), "services-" & name & ".db")
         SystemContext.SysInfo.CenterStore = Path.Combine(Path.GetTempPath(), "center-" & name & ".db")
+        SystemContext.SysInfo.SpoolFolder = Path.Combine(Path.GetTempPath(), "spool-" & name)
         SystemContext.ComMemberID = "M0001"
         SystemContext.LoginGroupID = "G01"
         SystemContext.LoginUserID = "U0001"
@@ -23,6 +24,7 @@ Public Class ServicesTests
         DataAccess.GetInstance().Dispose()
         File.Delete(SystemContext.SysInfo.DatabaseFile)
         File.Delete(SystemContext.SysInfo.CenterStore)
+        If Directory.Exists(SystemContext.SysInfo.SpoolFolder) Then Directory.Delete(SystemContext.SysInfo.SpoolFolder, True)
     End Sub
 
     <Theory>
@@ -97,6 +99,24 @@ Public Class ServicesTests
         Dim data = SetNumbers(1)
         Assert.Equal("100000010003", data.Rows(0)("tsuiseki_no").ToString())
         Assert.Equal({"10000001000"}, LiveRangeStarts())
+    End Sub
+
+    <Fact>
+    Public Sub PrintJuryoshoAndHaiSiteiHikae_PrintTheListAndTheSlipOnTheDefaultPrinter()
+        For Each k In {"K1", "K2"}
+            Execute("insert into T070DpcPlnTrxHer_1 (com_member_id, com_pc_id, login_group_id, login_user_id, kanri_no, meisai_no, meisai_eda_no, todoke_kokyaku1_nm) values ('M0001', '01', 'G01', 'U0001', '" & k & "', 1, 1, '" & k & " 様')")
+            Execute("insert into T070DpcPlnTrxHer_2 (com_member_id, com_pc_id, login_group_id, login_user_id, kanri_no, meisai_no, meisai_eda_no, kakitome_security_sbt) values ('M0001', '01', 'G01', 'U0001', '" & k & "', 1, 1, '1')")
+        Next
+        Dim data As New DataTable
+        For Each column As String In {"kanri_no", "tracking_no_fmt", "juryosyo_id", "tsuiseki_no"}
+            data.Columns.Add(column)
+        Next
+        data.Rows.Add("K1", "1000-0000-0004", "M000100000001", "100000000004")
+        data.Rows.Add("K2", "1000-0000-0015", "M000100000001", "100000000015")
+        ItemLabelPrintProcessor.PrintJuryosho("M000100000001", data)
+        ItemLabelPrintProcessor.PrintHaiSiteiHikae(data)
+        Dim tray As String = Path.Combine(SystemContext.SysInfo.SpoolFolder, "LabelPrinter1", "Tray1")
+        Assert.Equal(2, Directory.GetFiles(tray, "page-*.png").Length)
     End Sub
 
 End Class

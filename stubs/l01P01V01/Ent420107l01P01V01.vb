@@ -59,7 +59,7 @@ Namespace Global.jp.pelrora.LabelPrintClient.l01P01V01
             Return lines
         End Function
 
-        ''' <summary>Runs the shipped layout printform\l01P01V01\&lt;report&gt;.rpx over the lines and prints it.</summary>
+        ''' <summary>Runs the shipped layout printform\l01P01V01\&lt;report&gt;.rpx over the lines and prints it on the default printer.</summary>
         Private Shared Sub PrintReport(reportId As String, lines As DataTable)
             Dim report As New ActiveReport
             Using reader As XmlReader = XmlReader.Create(SystemContext.GetPath("printform\l01P01V01\" & reportId & ".rpx"))
@@ -67,6 +67,8 @@ Namespace Global.jp.pelrora.LabelPrintClient.l01P01V01
             End Using
             report.DataSource = lines
             report.Run()
+            ' The module is given no printer: it prints to the first one of the settings, the default.
+            report.Document.Printer.PrinterName = SystemContext.SysInfo.Printers(0).Name
             report.Document.Print(False, False, False)
         End Sub
 

@@ -23,7 +23,7 @@ Public Class DataLayerTests
         File.Delete(SystemContext.SysInfo.DatabaseFile)
     End Sub
 
-    Private Shared Sub Execute(sql As String)
+    Friend Shared Sub Execute(sql As String)
         Using query = DataAccess.GetInstance().CreatePreparedQuery(sql)
             query.ExecuteNoQuery()
         End Using

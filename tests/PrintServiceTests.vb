@@ -18,8 +18,6 @@ Public Class PrintServiceTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        LabelPrintService.RePrint_Hukusya = False
-        LabelPrintService.m_Ittai = False
         LabelPrintService.m_Ittai_TenOverMeisaiFlg = False
         DataAccess.GetInstance().Dispose()
         File.Delete(SystemContext.SysInfo.DatabaseFile)
@@ -61,10 +59,33 @@ Public Class PrintServiceTests
         Return service
     End Function
 
-    ''' <summary>Previews the work rows (print without printing) and gives the table the label was run with.</summary>
-    Private Shared Function PreviewTable(service As LabelPrintService) As DataTable
-        Assert.True(service.print(False, Nothing, True, "4-4-4", 12, False, False, 0))
-        Return DirectCast(service._report.DataSource, DataTable)
+    ''' <summary>The print table of the first work key with its label row, built as printProcess builds it.</summary>
+    Private Shared Function PrintTable(isPreview As Boolean) As DataTable
+        Dim processor As New ItemLabelPrintProcessor(DataAccess.GetInstance())
+        Dim keys, work, define, label, printer, header, detail As DataTable
+        processor.selectPrintKeyData(keys)
+        processor.selectPrintWorkDataInit()
+        processor.selectPrintWorkData(keys.Rows(0), work)
+        processor.selectReportDefineData("1100001", define)
+        processor.selectLabelSettingData("1100001", label)
+        processor.selectPrinterSettingData("1100001", 0, printer)
+        processor.selectReportDefineHeaderData("1100001", 0, header)
+        processor.selectReportDefineDetailData("1100001", 0, detail)
+        Dim configSet As New DataSet
+        configSet.Tables.AddRange({define, label, printer, header, detail})
+        Dim table = ItemLabelPrintProcessor.createPrintTable(configSet)
+        Dim row As DataRow = table.NewRow()
+        processor.setPrintDataToPrintTable(configSet, work.Rows(0), row, label.Rows(0)("yobi2_kbn"), CInt(label.Rows(0)("yobi3_kbn")), isPreview, False)
+        table.Rows.Add(row)
+        processor.setPrintShohinDataToPrintTable(configSet, work, row)
+        Return table
+    End Function
+
+    ''' <summary>A step printout applies to the print table before the report runs. (The report itself needs a layout
+    ''' under the program's startup folder, which is the test runner's here.)</summary>
+    Private Shared Function PrintoutStep(name As String, ParamArray args As Object()) As DataTable
+        Dim method = GetType(ItemLabelPrintProcessor).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return DirectCast(method.Invoke(New ItemLabelPrintProcessor(DataAccess.GetInstance()), args), DataTable)
     End Function
 
     <Theory>
@@ -104,6 +125,53 @@ Public Class PrintServiceTests
         ' number moved by the offset of setting 53.
         Assert.Equal({"1|K1|菓子|100000000015|100000001010", "2|K1|茶|100000000015|100000001010", "3|K1|海苔|100000000015|100000001010", "4|K2||100000000026|100000001021"},
                      rows.AsEnumerable().Select(Function(r) String.Join("|", r("seq_no"), r("kanri_no"), r("shohin_nm"), r("tracking_no"), r("fukuro_tracking_no"))).ToArray())
+    End Sub
+
+    <Theory>
+    <InlineData("4-4-4", "0", False, "1000-0000-0015|0015")>
+    <InlineData("12", "0", False, "100000000015|0015")>
+    <InlineData("4-4-4", "2", False, "|0015")>
+    <InlineData("4-4-4", "2", True, "1000-0000-0015|0015")>
+    Public Sub SetPrintDataToPrintTable_CutsTheTrackingNumberByTheConfigsFormat_OrHidesItOnPrintWhenSet(format As String, display As String, isPreview As Boolean, expected As String)
+        Execute("update T070PrtLblCnfMst set yobi2_kbn = '" & format & "', yobi5_kbn = '" & display & "'")
+        AddPlan("K1", 1, "菓子")
+        WritePrintWork()
+
+        Dim row = PrintTable(isPreview).Rows(0)
+
+        Assert.Equal(expected, row("tracking_no_fmt").ToString() & "|" & row("tracking_no_under4").ToString())
+    End Sub
+
+    <Theory>
+    <InlineData("101010", "|依頼 花子||菓子||2024/06/01")>
+    <InlineData("010101", "郵便 太郎||1500||なまもの|")>
+    Public Sub HukusyaControl_BlanksTheSectionsOfItsMask(mask As String, expected As String)
+        AddPlan("K1", 1, "菓子")
+        Execute("update T070DpcPlnTrxHer_1 set goirai_kokyaku1_nm = '依頼 花子', haitatsushitei_ymd = '20240601'")
+        Execute("update T070DpcPlnTrxHer_2 set kiji1_nm = 'なまもの'")
+        Execute("update T070DpcPlnTrxHer_3 set daibiki_shinadai_kingaku = 1500")
+        WritePrintWork()
+
+        Dim row = PrintoutStep("HukusyaControl", PrintTable(True), mask).Rows(0)
+
+        Assert.Equal(expected, String.Join("|", {"receiver_nm_1", "kokyaku_nm_1", "payment_amt", "shohin_nm001", "kiji_nm_1", "delivery_appoint_ymd"}.Select(Function(c) row(c).ToString())))
+    End Sub
+
+    <Fact>
+    Public Sub IttaiControl_SpreadsMoreThanTenItemsOverTheLabelAndItsCopy_WithTheTotalsAndTaxOfAll()
+        AddPlan("202405010001", 1, Enumerable.Range(1, 12).Select(Function(i) "品" & i).ToArray())
+        WritePrintWork()
+        ' printProcess marks the label and adds a copy for each further ten lines.
+        Dim table = PrintTable(True)
+        table.Rows(0)("ittai_okurijoprint_flg") = "1"
+        table.Rows.Add(table.Rows(0).ItemArray)("ittai_okurijoprint_flg") = "0"
+        LabelPrintService.m_Ittai_TenOverMeisaiFlg = True
+
+        Dim rows = PrintoutStep("IttaiControl", table).Rows
+
+        Assert.Equal({"0|品1|品10|7800|4200|3600|638", "1|品11|品12|7800|4200|3600|638"},
+                     rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r("ittai_seikyuprint_flg"), r("ittai_shohin_nm1"), r(If(r("ittai_seikyuprint_flg") = "0", "ittai_shohin_nm10", "ittai_shohin_nm2")),
+                                                                           r("ittai_seikyugoukei_amt"), r("ittai_percent8_goukei_amt"), r("ittai_percent10_goukei_amt"), r("ittai_seikyushohizei_amt"))).ToArray())
     End Sub
 
 End Class

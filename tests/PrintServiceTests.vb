@@ -28,7 +28,7 @@ Public Class PrintServiceTests
     End Sub
 
     ''' <summary>Plan kanriNo (headers _1/_2/_3 of meisai 1: a single parcel of yubin_sbt 0, tracking number
-    ''' 1000000000 &amp; seqNo with its check digit) with one detail line per item name.</summary>
+    ''' 10000000000 + seqNo with its check digit) with one detail line per item name.</summary>
     Private Shared Sub AddPlan(kanriNo As String, seqNo As Integer, ParamArray items As String())
         Dim key = String.Format("'M0001', '01', 'G01', 'U0001', '{0}', 1, 0", kanriNo)
         Dim cols = "com_member_id, com_pc_id, login_group_id, login_user_id, kanri_no, meisai_no, meisai_eda_no"
@@ -53,11 +53,9 @@ Public Class PrintServiceTests
     End Function
 
     ''' <summary>Writes the print work rows of every plan, as printStart does.</summary>
-    Private Shared Function WritePrintWork() As LabelPrintService
-        Dim service As New LabelPrintService(DataAccess.GetInstance())
-        Assert.True(service.Insert2PrintWork(Plans(), Info()))
-        Return service
-    End Function
+    Private Shared Sub WritePrintWork()
+        Assert.True(New LabelPrintService(DataAccess.GetInstance()).Insert2PrintWork(Plans(), Info()))
+    End Sub
 
     ''' <summary>The print table of the first work key with its label row, built as printProcess builds it.</summary>
     Private Shared Function PrintTable(isPreview As Boolean) As DataTable

@@ -1,0 +1,304 @@
+Imports System.IO
+Imports Byd.Connection
+Imports jp.pelrora.LabelPrintClient.DpcPlanTransaction
+Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
+Imports jp.pelrora.LabelPrintClient.Z01I01V01.Forms
+
+''' <summary>The jobs end to end as a caller runs them: the shipping-label dialog over the example's sample plan rows
+''' (examples/ShowLabelDialog/sample-plan.sql), the test-print window, UpdateTsuisekiNo and TestPrint. Forms run under
+''' Xvfb; a DialogDriver answers every message box with its first button (OK / Yes). Each test has a fresh database,
+''' center store and spool folder.</summary>
+Public Class JobsTests
+    Implements IDisposable
+
+    Private ReadOnly m_Settings As String
+    Private ReadOnly m_Spool As String
+
+    Public Sub New()
+        SystemContext.Initialize()
+        m_Settings = File.ReadAllText(SystemContext.GetPath(SystemContext.SettingsPath))
+        Dim name As String = Path.Combine(Path.GetTempPath(), "jobs-" & Guid.NewGuid().ToString("N"))
+        m_Spool = name & "-spool"
+        SystemContext.SysInfo.DatabaseFile = name & ".db"
+        SystemContext.SysInfo.CenterStore = name & "-center.db"
+        SystemContext.SysInfo.SpoolFolder = m_Spool
+        SystemContext.ComMemberID = "M0001"
+        SystemContext.ComPcID = "01"
+        SystemContext.LoginGroupID = "G01"
+        SystemContext.LoginUserID = "U0001"
+        Execute(File.ReadAllText(SystemContext.GetPath("sample-plan.sql")))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DataAccess.GetInstance().Dispose()
+        File.WriteAllText(SystemContext.GetPath(SystemContext.SettingsPath), m_Settings)
+        File.Delete(SystemContext.SysInfo.DatabaseFile)
+        File.Delete(SystemContext.SysInfo.CenterStore)
+        If Directory.Exists(m_Spool) Then Directory.Delete(m_Spool, True)
+    End Sub
+
+    Private Shared Sub Execute(sql As String)
+        Using query = DataAccess.GetInstance().CreatePreparedQuery(sql)
+            query.ExecuteNoQuery()
+        End Using
+    End Sub
+
+    ''' <summary>The first column of the rows of a query, as text.</summary>
+    Private Shared Function Column(sql As String) As String()
+        Dim table As New DataTable
+        Using query = DataAccess.GetInstance().CreatePreparedQuery(sql)
+            query.Fill(table)
+        End Using
+        Return table.AsEnumerable().Select(Function(r) r(0).ToString()).ToArray()
+    End Function
+
+    Private Shared Function Numbers() As String()
+        Return Column("select tsuiseki_no from T070DpcPlnTrxHer_1 where print_no = '1100001' order by kanri_no")
+    End Function
+
+    ''' <summary>The spooled pages, as printer/tray/file.</summary>
+    Private Function Pages() As String()
+        If Not Directory.Exists(m_Spool) Then Return New String() {}
+        Return Directory.GetFiles(m_Spool, "*.png", SearchOption.AllDirectories).Select(Function(f) f.Substring(m_Spool.Length + 1).Replace("\"c, "/"c)).OrderBy(Function(f) f).ToArray()
+    End Function
+
+    ''' <summary>The form's control of that name (late bound).</summary>
+    Private Shared Function C(form As Form, name As String) As Object
+        Return form.Controls.Find(name, True)(0)
+    End Function
+
+    ''' <summary>The dialog as the example opens it: the user's plan rows of the report code.</summary>
+    Private Shared Function Dialog(code As String, Optional reprint As Boolean = False) As ShippingLabelPrintForm
+        Dim data As DataTable = Nothing
+        EntT070DpcPlnTrxHer.SelectTransactionData(data, "T070DpcPlnTrxHer_1.login_user_id = 'U0001'", "T070DpcPlnTrxHer_1.print_no = '" & code & "'")
+        Dim form As New ShippingLabelPrintForm With {.PrintData = data, .ComPrintNo = code, .ReportName = code, .RePrint = reprint}
+        form.Show()
+        Return form
+    End Function
+
+    ''' <summary>Runs the action and returns the page count of the preview viewer it opened (0 if none).</summary>
+    Private Shared Function Viewed(action As Action) As Integer
+        Dim count As Integer = 0
+        DialogDriver.WhenShown(Of PrintPreviewForm)(
+            Sub(viewer)
+                viewer.ShowPage(Integer.MaxValue)
+                count = viewer.PageIndex + 1
+                viewer.Close()
+            End Sub)
+        action()
+        Return count
+    End Function
+
+    ''' <summary>Prints the report code's rows through the dialog, answering Yes; returns the messages shown.</summary>
+    Private Shared Function Printed(code As String, Optional reprint As Boolean = False, Optional setUp As Action(Of ShippingLabelPrintForm) = Nothing) As List(Of String)
+        Using form = Dialog(code, reprint), driver As New DialogDriver
+            If setUp IsNot Nothing Then setUp(form)
+            C(form, "printCommand").PerformClick()
+            Return driver.Messages
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub StartAndTestPrint_PreviewsThisMachinesWorkRows()
+        Using form = Dialog("1100001"), driver As New DialogDriver
+            Viewed(Sub() C(form, "previewCommand").PerformClick())
+        End Using
+        SystemContext.ComMemberID = String.Empty
+        Using form As New PrintTestForm, driver As New DialogDriver
+            form.Show()
+            C(form, "ComMemberIDText").Text = "M0001"
+            C(form, "PCIDText").Text = "01"
+            C(form, "LoginGroupIDText").Text = "G01"
+            C(form, "LoginUserIDText").Text = "U0001"
+            Assert.Equal(1, Viewed(Sub() C(form, "TestDataCreateCommand").PerformClick()))
+            Assert.Equal("M0001", SystemContext.ComMemberID)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpenDialog_ShowsNameCountsAndDefaultPrinter_AndCancelCloses()
+        Using form = Dialog("1100001")
+            Assert.Equal({"1100001", "1枚", "4件"}, {C(form, "printNameLabel").Text, C(form, "printCntLabel").Text, C(form, "dataCntLabel").Text})
+            Assert.Equal({"LabelPrinter1", "Tray1"}, {C(form, "cmbPrinterName").Text, C(form, "cmbTrayName").Text})
+            Assert.True(C(form, "PosSelectCommand").Visible)
+            C(form, "exitCommand").PerformClick()
+            Assert.True(form.IsDisposed OrElse Not form.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Preview_ShowsTheLabels_WithoutNumbersOrPrintingOrTouchingThePlanRows()
+        Using form = Dialog("1100001"), driver As New DialogDriver
+            Assert.Equal(1, Viewed(Sub() C(form, "previewCommand").PerformClick()))
+        End Using
+        Assert.Equal(4, Column("select tracking_no from T070WrkTblPriIvc where machine_id = 'MACHINE01'").Count(Function(n) n = "XXXXXXXXXXXX"))
+        Assert.All(Numbers(), Sub(n) Assert.Equal("", n))
+        Assert.Empty(Pages())
+    End Sub
+
+    <Fact>
+    Public Sub Print_Offline_TakesNumbersFromTheLocalRange_PrintsAndMarksTheRows()
+        Printed("1100001")
+        Assert.Equal({"100000000004", "100000000015", "100000000026", "100000000030"}, Numbers())
+        Assert.Equal({"10000000004"}, Column("select tsuiseki_no_now from T070TsuisekiNo"))
+        Assert.Equal(4, Column("select okuriprint_ymd from T070DpcPlnTrxHer_3 where okuriprint_ymd is not null and kanri_no like 'P000%'").Length)
+        Assert.Equal({"LabelPrinter1/Tray1/page-0001.png"}, Pages())
+    End Sub
+
+    <Fact>
+    Public Sub Print_Online_AsksTheCenterForARangeWhenTheLocalOneIsUsedUp()
+        Execute("update T070MemberDic set env_kbn = '0'")
+        Execute("update T070TsuisekiNo set tsuiseki_no_now = '10000001000'")
+        Printed("1100001")
+        Assert.Equal({"100000010003", "100000010014", "100000010025", "100000010036"}, Numbers())
+        Assert.Single(Pages())
+    End Sub
+
+    Private Shared Sub HandNumbered(Optional field11 As String = "1")
+        Execute("update T070PrtLblCnfMst set yobi1_kbn = '2'")
+        Execute("update T070SysControl set field11 = '" & field11 & "'")
+    End Sub
+
+    <Fact>
+    Public Sub Print_HandEnteredNumbers_ContinueFromTheStartNumber()
+        HandNumbered()
+        Printed("1100001", setUp:=Sub(f) C(f, "startTsuisekiNoText").Text = "100000000500")
+        Assert.Equal({"100000000500", "100000000511", "100000000522", "100000000533"}, Numbers())
+        Assert.Single(Pages())
+    End Sub
+
+    <Theory>
+    <InlineData("100000000501", "開始お問い合わせ番号のチェックディジットが不正です。")>
+    <InlineData("10000000050", "開始お問い合わせ番号は12文字入力してください。")>
+    Public Sub Print_HandEnteredNumber_IsRefused_WhenItsCheckDigitOrLengthIsWrong(start As String, message As String)
+        HandNumbered()
+        Assert.Equal({message}, Printed("1100001", setUp:=Sub(f) C(f, "startTsuisekiNoText").Text = start))
+        Assert.Empty(Pages())
+    End Sub
+
+    <Fact>
+    Public Sub StartPosition_SkipsTheChosenPositions_OnTheFirstSheet()
+        Dim messages = Printed("1100001", setUp:=
+            Sub(f)
+                DialogDriver.WhenShown(Of StartPositionForm)(
+                    Sub(p)
+                        p.cmbSkipLabels.SelectedIndex = 2
+                        p.cmdOk.PerformClick()
+                    End Sub)
+                C(f, "PosSelectCommand").PerformClick()
+                Assert.Equal("2枚", C(f, "printCntLabel").Text)
+            End Sub)
+        Assert.Equal(2, Pages().Length)
+        Assert.Equal(4, Numbers().Count(Function(n) n <> ""))
+    End Sub
+
+    <Fact>
+    Public Sub Reprint_PrintsTheCopies_AndSavesTheDetailFlags()
+        Printed("1100001")
+        HandNumbered("0")
+        Dim before = Numbers()
+        Printed("1100001", True,
+            Sub(f)
+                Assert.True(C(f, "SaiInziPanel").Visible)
+                C(f, "HukusuMaisuTxt").Text = "2"
+                C(f, "TodokeChk").Checked = True
+                C(f, "KibouChk").Checked = True
+            End Sub)
+        Assert.Equal(3, Pages().Length)
+        Assert.Equal(before, Numbers())
+        Assert.Contains("<PrintControl>100001</PrintControl>", File.ReadAllText(SystemContext.GetPath(SystemContext.SettingsPath)))
+        SystemContext.Initialize()
+        Using form = Dialog("1100001", True)
+            Assert.Equal({True, False, True}, {C(form, "TodokeChk").Checked, C(form, "IraiChk").Checked, C(form, "KibouChk").Checked})
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("0")>
+    <InlineData("501")>
+    Public Sub Reprint_RefusesACopyCountOutOfRange(count As String)
+        Printed("1100001")
+        HandNumbered("0")
+        Dim messages = Printed("1100001", True, Sub(f) C(f, "HukusuMaisuTxt").Text = count)
+        Assert.Equal({"複数枚指示は500以下の数で入力してください。"}, messages)
+        Assert.Single(Pages())
+    End Sub
+
+    <Fact>
+    Public Sub PrinterChange_PrintsToTheChosenPrinter_AndUncheckingRestoresTheDefault()
+        Printed("1100001", setUp:=
+            Sub(f)
+                C(f, "chkChangePrintEnabled").Checked = True
+                C(f, "cmbPrinterName").SelectedValue = "LabelPrinter1"
+                C(f, "cmbTrayName").SelectedValue = "1"
+                C(f, "chkChangePrintEnabled").Checked = False
+                Assert.Equal("Tray1", C(f, "cmbTrayName").Text)
+                C(f, "chkChangePrintEnabled").Checked = True
+                C(f, "cmbPrinterName").SelectedValue = "LabelPrinter2"
+            End Sub)
+        Assert.Equal({"LabelPrinter2/Tray1/page-0001.png"}, Pages())
+    End Sub
+
+    <Fact>
+    Public Sub Print_WithNoPrinterChosen_IsRefused()
+        Execute("delete from T070MstPrintrStg")
+        Dim messages = Printed("1100001", setUp:=Sub(f) C(f, "cmbPrinterName").SelectedIndex = -1)
+        Assert.Single(messages)
+        Assert.Contains("プリンタ", messages(0))
+        Assert.Empty(Pages())
+    End Sub
+
+    <Fact>
+    Public Sub Print_WithADesignatedDeliveryDateBeforeToday_IsRefused()
+        Execute("update T070DpcPlnTrxHer_1 set haitatsushitei_ymd = '" & Date.Today.AddDays(-1).ToString("yyyyMMdd") & "' where kanri_no = 'P0002'")
+        Dim messages = Printed("1100001")
+        Assert.Single(messages)
+        Assert.Empty(Pages())
+        Assert.All(Numbers(), Sub(n) Assert.Equal("", n))
+    End Sub
+
+    <Fact>
+    Public Sub UpdateTsuisekiNo_WritesNumbersWithoutPrinting()
+        Using form As New ShippingLabelPrintForm
+            Dim data As DataTable = Nothing
+            EntT070DpcPlnTrxHer.SelectTransactionData(data, "T070DpcPlnTrxHer_1.print_no = '1100001'")
+            form.PrintData = data
+            form.ComPrintNo = "1100001"
+            Assert.True(form.UpdateTsuisekiNo())
+        End Using
+        Assert.Equal({"100000000004", "100000000015", "100000000026", "100000000030"}, Numbers())
+        Assert.Equal(4, Column("select tsuiseki_no_ymd from T070DpcPlnTrxHer_3 where tsuiseki_no_ymd is not null and okuriprint_ymd is null").Length)
+        Assert.Empty(Pages())
+    End Sub
+
+    <Fact>
+    Public Sub TestPrint_CopiesTheOtherMachinesWorkRowsUnderTheReportCode_AndPreviewsThem()
+        Using form = Dialog("1100001"), driver As New DialogDriver
+            Viewed(Sub() C(form, "previewCommand").PerformClick())
+        End Using
+        Execute("update T070WrkTblPriIvc set machine_id = 'MACHINE02'")
+        Assert.Equal(3, Viewed(Sub() Call New LabelPrintService(DataAccess.GetInstance()).TestPrint("MACHINE02", "1100570", "0")))
+        Assert.Equal(4, Column("select comprint_no from T070WrkTblPriIvc where machine_id = 'MACHINE01'").Count(Function(c) c = "1100570"))
+    End Sub
+
+    <Fact>
+    Public Sub Print_RegisteredParcels_AsksForTheReceiptList_AndRecordsItsId()
+        Execute("insert into T070ConvrnPslClaCgoPdt select '1', horei_sbt, motochaku_sbt, daibiki_sbt, '1', yupack_oufuk_kbn, kukoriyo_kbn, leisure_kbn, over_25kg_kbn, haitatsu_zon_shiteiyubin_sbt, haitatsushitei_sbt, haitatsushitei_yobi_sbt, jigyoshoshishobako_kbn, daibiki_matome_kbn, yumail_spsiyo_kbn, label_print_shohin_cd, tsuiseki_no_shikibetsu_cd, no_shohin_cd, yuubin_bunrui_cd from T070ConvrnPslClaCgoPdt")
+        Execute("update T070DpcPlnTrxHer_2 set yubin_sbt = '1', kakitome_security_sbt = '1' where kanri_no = 'P0001'")
+        Dim messages = Printed("1100001")
+        Assert.Contains(messages, Function(m) m.Contains("差出票"))
+        Assert.Equal({"M000100000001"}, Column("select juryosyo_id from T070DpcPlnTrxHer_3 where kanri_no = 'P0001'"))
+        Assert.Contains(Pages(), Function(p) Not p.StartsWith("LabelPrinter1/"))
+    End Sub
+
+    <Theory>
+    <InlineData("1100570")>
+    <InlineData("1100783001")>
+    Public Sub ReportVariants_PreviewTheirOwnLayout(code As String)
+        Execute("update T070DpcPlnTrxHer_1 set print_no = '" & code & "' where kanri_no = 'P0101'")
+        Using form = Dialog(code), driver As New DialogDriver
+            Assert.Equal(1, Viewed(Sub() C(form, "previewCommand").PerformClick()))
+        End Using
+    End Sub
+
+End Class

@@ -27,6 +27,11 @@ Public Class JobsTests
         SystemContext.LoginGroupID = "G01"
         SystemContext.LoginUserID = "U0001"
         Execute(File.ReadAllText(SystemContext.GetPath("sample-plan.sql")))
+        ' Under a test runner the program's folder (Application.StartupPath) is the runner's: name the layouts in full.
+        Using query = DataAccess.GetInstance().CreatePreparedQuery("update T070SepDefLdgShtMstHer set report_file_nm = :dir || report_file_nm")
+            query.SetString("dir", SystemContext.GetPath("printform\org\"))
+            query.ExecuteNoQuery()
+        End Using
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -155,7 +160,7 @@ Public Class JobsTests
     End Sub
 
     Private Shared Sub HandNumbered(Optional field11 As String = "1")
-        Execute("update T070PrtLblCnfMst set yobi1_kbn = '2'")
+        Execute("update T070PrtLblCnfMst set yobi5_kbn = '2'")
         Execute("update T070SysControl set field11 = '" & field11 & "'")
     End Sub
 
@@ -287,7 +292,7 @@ Public Class JobsTests
         Execute("update T070DpcPlnTrxHer_2 set yubin_sbt = '1', kakitome_security_sbt = '1' where kanri_no = 'P0001'")
         Dim messages = Printed("1100001")
         Assert.Contains(messages, Function(m) m.Contains("差出票"))
-        Assert.Equal({"M000100000001"}, Column("select juryosyo_id from T070DpcPlnTrxHer_3 where kanri_no = 'P0001'"))
+        Assert.Equal({"x"}, Column("select juryosyo_id from T070DpcPlnTrxHer_3 where kanri_no = 'P0001'"))
         Assert.Contains(Pages(), Function(p) Not p.StartsWith("LabelPrinter1/"))
     End Sub
 

@@ -167,8 +167,8 @@ Public Class JobsTests
     <Fact>
     Public Sub Print_HandEnteredNumbers_ContinueFromTheStartNumber()
         HandNumbered()
-        Printed("1100001", setUp:=Sub(f) C(f, "startTsuisekiNoText").Text = "100000000500")
-        Assert.Equal({"100000000500", "100000000511", "100000000522", "100000000533"}, Numbers())
+        Printed("1100001", setUp:=Sub(f) C(f, "startTsuisekiNoText").Text = "100000000505")
+        Assert.Equal({"100000000505", "100000000516", "100000000520", "100000000531"}, Numbers())
         Assert.Single(Pages())
     End Sub
 
@@ -183,7 +183,7 @@ Public Class JobsTests
 
     <Fact>
     Public Sub StartPosition_SkipsTheChosenPositions_OnTheFirstSheet()
-        Dim messages = Printed("1100001", setUp:=
+        Printed("1100001", setUp:=
             Sub(f)
                 DialogDriver.WhenShown(Of StartPositionForm)(
                     Sub(p)
@@ -247,17 +247,14 @@ Public Class JobsTests
     <Fact>
     Public Sub Print_WithNoPrinterChosen_IsRefused()
         Execute("delete from T070MstPrintrStg")
-        Dim messages = Printed("1100001", setUp:=Sub(f) C(f, "cmbPrinterName").SelectedIndex = -1)
-        Assert.Single(messages)
-        Assert.Contains("プリンタ", messages(0))
+        Assert.Equal({"プリンタが設定されていません。プリンタを選択してください。"}, Printed("1100001", setUp:=Sub(f) C(f, "cmbPrinterName").SelectedIndex = -1))
         Assert.Empty(Pages())
     End Sub
 
     <Fact>
     Public Sub Print_WithADesignatedDeliveryDateBeforeToday_IsRefused()
         Execute("update T070DpcPlnTrxHer_1 set haitatsushitei_ymd = '" & Date.Today.AddDays(-1).ToString("yyyyMMdd") & "' where kanri_no = 'P0002'")
-        Dim messages = Printed("1100001")
-        Assert.Single(messages)
+        Assert.Equal({"配達指定日が過去の日付のデータがあるため、印刷できません。"}, Printed("1100001"))
         Assert.Empty(Pages())
         Assert.All(Numbers(), Sub(n) Assert.Equal("", n))
     End Sub
@@ -292,8 +289,8 @@ Public Class JobsTests
         Execute("update T070DpcPlnTrxHer_2 set yubin_sbt = '1', kakitome_security_sbt = '1' where kanri_no = 'P0001'")
         Dim messages = Printed("1100001")
         Assert.Contains(messages, Function(m) m.Contains("差出票"))
-        Assert.Equal({"x"}, Column("select juryosyo_id from T070DpcPlnTrxHer_3 where kanri_no = 'P0001'"))
-        Assert.Contains(Pages(), Function(p) Not p.StartsWith("LabelPrinter1/"))
+        Assert.Equal({"M000100000001"}, Column("select juryosyo_id from T070DpcPlnTrxHer_3 where kanri_no = 'P0001'"))
+        Assert.Equal(2, Pages().Length) ' the labels and the receipt list
     End Sub
 
     <Theory>

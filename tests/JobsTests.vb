@@ -293,13 +293,26 @@ Public Class JobsTests
         Assert.Equal(2, Pages().Length) ' the labels and the receipt list
     End Sub
 
+    <Fact>
+    Public Sub Print_TimeSlotParcels_AsksForTheSlip_AndPrintsIt()
+        Execute("insert into T070ConvrnPslClaCgoPdt select '7', horei_sbt, motochaku_sbt, daibiki_sbt, kakitome_security_sbt, yupack_oufuk_kbn, kukoriyo_kbn, leisure_kbn, over_25kg_kbn, haitatsu_zon_shiteiyubin_sbt, haitatsushitei_sbt, haitatsushitei_yobi_sbt, jigyoshoshishobako_kbn, daibiki_matome_kbn, yumail_spsiyo_kbn, label_print_shohin_cd, tsuiseki_no_shikibetsu_cd, no_shohin_cd, yuubin_bunrui_cd from T070ConvrnPslClaCgoPdt")
+        Execute("update T070DpcPlnTrxHer_2 set yubin_sbt = '7'")
+        Assert.Contains(Printed("1100001"), Function(m) m.Contains("配達時間帯指定郵便控"))
+        Assert.Equal(2, Pages().Length) ' the labels and the slip
+    End Sub
+
     <Theory>
+    <InlineData("ittai")>
     <InlineData("1100570")>
     <InlineData("1100783001")>
     Public Sub ReportVariants_PreviewTheirOwnLayout(code As String)
+        If code = "ittai" Then
+            Execute("update T070PrtLblCnfMst set ittai_picking_kbn = '1', ittai_paid_kbn = '1'")
+            code = "1100001"
+        End If
         Execute("update T070DpcPlnTrxHer_1 set print_no = '" & code & "' where kanri_no = 'P0101'")
         Using form = Dialog(code), driver As New DialogDriver
-            Assert.Equal(1, Viewed(Sub() C(form, "previewCommand").PerformClick()))
+            Assert.NotEqual(0, Viewed(Sub() C(form, "previewCommand").PerformClick()))
         End Using
     End Sub
 

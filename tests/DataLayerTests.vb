@@ -8,26 +8,7 @@ Imports jp.pelrora.LabelPrintClient.Z01I01V01.Utility
 ''' <summary>The data layer through the project's own entities, each test on a fresh database made from the shipped
 ''' schema and its master data (member M0001, PC 01, group G01, user U0001).</summary>
 Public Class DataLayerTests
-    Implements IDisposable
-
-    Public Sub New()
-        SystemContext.Initialize()
-        SystemContext.SysInfo.DatabaseFile = Path.Combine(Path.GetTempPath(), "datalayer-" & Guid.NewGuid().ToString("N") & ".db")
-        SystemContext.ComMemberID = "M0001"
-        SystemContext.LoginGroupID = "G01"
-        SystemContext.LoginUserID = "U0001"
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        DataAccess.GetInstance().Dispose()
-        File.Delete(SystemContext.SysInfo.DatabaseFile)
-    End Sub
-
-    Friend Shared Sub Execute(sql As String)
-        Using query = DataAccess.GetInstance().CreatePreparedQuery(sql)
-            query.ExecuteNoQuery()
-        End Using
-    End Sub
+    Inherits FreshDatabase
 
     ''' <summary>Header rows of kanri_no K1, meisai 1 and 2, in all three tables (the row's own tracking number).</summary>
     Private Shared Sub AddHeaders()

@@ -9,23 +9,11 @@ Imports jp.pelrora.LabelPrintClient.Z01I01V01.Forms
 ''' Xvfb; a DialogDriver answers every message box with its first button (OK / Yes). Each test has a fresh database,
 ''' center store and spool folder.</summary>
 Public Class JobsTests
-    Implements IDisposable
+    Inherits FreshDatabase
 
-    Private ReadOnly m_Settings As String
-    Private ReadOnly m_Spool As String
+    Private ReadOnly m_Settings As String = File.ReadAllText(SystemContext.GetPath(SystemContext.SettingsPath))
 
     Public Sub New()
-        SystemContext.Initialize()
-        m_Settings = File.ReadAllText(SystemContext.GetPath(SystemContext.SettingsPath))
-        Dim name As String = Path.Combine(Path.GetTempPath(), "jobs-" & Guid.NewGuid().ToString("N"))
-        m_Spool = name & "-spool"
-        SystemContext.SysInfo.DatabaseFile = name & ".db"
-        SystemContext.SysInfo.CenterStore = name & "-center.db"
-        SystemContext.SysInfo.SpoolFolder = m_Spool
-        SystemContext.ComMemberID = "M0001"
-        SystemContext.ComPcID = "01"
-        SystemContext.LoginGroupID = "G01"
-        SystemContext.LoginUserID = "U0001"
         Execute(File.ReadAllText(SystemContext.GetPath("sample-plan.sql")))
         ' Under a test runner the program's folder (Application.StartupPath) is the runner's: name the layouts in full.
         Using query = DataAccess.GetInstance().CreatePreparedQuery("update T070SepDefLdgShtMstHer set report_file_nm = :dir || report_file_nm")
@@ -34,28 +22,10 @@ Public Class JobsTests
         End Using
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        DataAccess.GetInstance().Dispose()
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
         File.WriteAllText(SystemContext.GetPath(SystemContext.SettingsPath), m_Settings)
-        File.Delete(SystemContext.SysInfo.DatabaseFile)
-        File.Delete(SystemContext.SysInfo.CenterStore)
-        If Directory.Exists(m_Spool) Then Directory.Delete(m_Spool, True)
     End Sub
-
-    Private Shared Sub Execute(sql As String)
-        Using query = DataAccess.GetInstance().CreatePreparedQuery(sql)
-            query.ExecuteNoQuery()
-        End Using
-    End Sub
-
-    ''' <summary>The first column of the rows of a query, as text.</summary>
-    Private Shared Function Column(sql As String) As String()
-        Dim table As New DataTable
-        Using query = DataAccess.GetInstance().CreatePreparedQuery(sql)
-            query.Fill(table)
-        End Using
-        Return table.AsEnumerable().Select(Function(r) r(0).ToString()).ToArray()
-    End Function
 
     Private Shared Function Numbers() As String()
         Return Column("select tsuiseki_no from T070DpcPlnTrxHer_1 where print_no = '1100001' order by kanri_no")
@@ -63,8 +33,8 @@ Public Class JobsTests
 
     ''' <summary>The spooled pages, as printer/tray/file.</summary>
     Private Function Pages() As String()
-        If Not Directory.Exists(m_Spool) Then Return New String() {}
-        Return Directory.GetFiles(m_Spool, "*.png", SearchOption.AllDirectories).Select(Function(f) f.Substring(m_Spool.Length + 1).Replace("\"c, "/"c)).OrderBy(Function(f) f).ToArray()
+        If Not Directory.Exists(Spool) Then Return New String() {}
+        Return Directory.GetFiles(Spool, "*.png", SearchOption.AllDirectories).Select(Function(f) f.Substring(Spool.Length + 1).Replace("\"c, "/"c)).OrderBy(Function(f) f).ToArray()
     End Function
 
     ''' <summary>The form's control of that name (late bound).</summary>

@@ -7,24 +7,11 @@ Imports jp.pelrora.LabelPrintClient.Z01I01V01.Entity
 ''' <summary>LabelPrintService and ItemLabelPrintProcessor from plan rows to the label's print table, each test on a
 ''' fresh database (report 1100001: format 4-4-4, 12 digits, check digit kind 7).</summary>
 Public Class PrintServiceTests
-    Implements IDisposable
+    Inherits FreshDatabase
 
-    Public Sub New()
-        SystemContext.Initialize()
-        SystemContext.SysInfo.DatabaseFile = Path.Combine(Path.GetTempPath(), "printservice-" & Guid.NewGuid().ToString("N") & ".db")
-        SystemContext.ComMemberID = "M0001"
-        SystemContext.LoginGroupID = "G01"
-        SystemContext.LoginUserID = "U0001"
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         LabelPrintService.m_Ittai_TenOverMeisaiFlg = False
-        DataAccess.GetInstance().Dispose()
-        File.Delete(SystemContext.SysInfo.DatabaseFile)
-    End Sub
-
-    Private Shared Sub Execute(sql As String)
-        DataLayerTests.Execute(sql)
+        MyBase.Dispose()
     End Sub
 
     ''' <summary>Plan kanriNo (headers _1/_2/_3 of meisai 1: a single parcel of yubin_sbt 0, tracking number

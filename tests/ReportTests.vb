@@ -6,7 +6,7 @@ Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
 
 ''' <summary>The label reports through the project's report classes, each test on a fresh database and spool folder.</summary>
 Public Class ReportTests
-    Implements IDisposable
+    Inherits FreshDatabase
 
     ' A 2 x 3 inch page holding three 1-inch label positions, one below the other.
     Private Const SmallLayout As String =
@@ -18,20 +18,14 @@ Public Class ReportTests
         "</Section></Sections><PageSettings PaperWidth=""2880"" PaperHeight=""4320"" /></ActiveReportsLayout>"
 
     Private ReadOnly _layout As String = Path.Combine(Path.GetTempPath(), "report-" & Guid.NewGuid().ToString("N") & ".rpx")
-    Private ReadOnly _spool As String = Path.Combine(Path.GetTempPath(), "spool-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
-        SystemContext.Initialize()
-        SystemContext.SysInfo.DatabaseFile = Path.Combine(Path.GetTempPath(), "report-" & Guid.NewGuid().ToString("N") & ".db")
-        SystemContext.SysInfo.SpoolFolder = _spool
         File.WriteAllText(_layout, SmallLayout)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        DataAccess.GetInstance().Dispose()
-        File.Delete(SystemContext.SysInfo.DatabaseFile)
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
         File.Delete(_layout)
-        If Directory.Exists(_spool) Then Directory.Delete(_spool, True)
     End Sub
 
     Private Shared Function Layout(code As String) As String
@@ -143,8 +137,8 @@ Public Class ReportTests
         PrintOut("LabelPrinter1", "1")
         PrintOut("LabelPrinter1", "1")
         Assert.Equal({"page-0001.png", "page-0002.png"},
-                     Directory.GetFiles(Path.Combine(_spool, "LabelPrinter1", "Tray2")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
-        Assert.Single(Directory.GetDirectories(_spool, "*", SearchOption.AllDirectories).Where(Function(d) Path.GetFileName(d).StartsWith("Tray")))
+                     Directory.GetFiles(Path.Combine(Spool, "LabelPrinter1", "Tray2")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+        Assert.Single(Directory.GetDirectories(Spool, "*", SearchOption.AllDirectories).Where(Function(d) Path.GetFileName(d).StartsWith("Tray")))
     End Sub
 
     <Theory>
@@ -152,7 +146,7 @@ Public Class ReportTests
     <InlineData("LabelPrinter2", "1")>
     Public Sub AnUnknownPrinterOrTrayFailsAsAPrinterSettingError(printer As String, tray As String)
         Assert.Throws(Of PrinterSettingException)(Sub() PrintOut(printer, tray))
-        Assert.False(Directory.Exists(_spool))
+        Assert.False(Directory.Exists(Spool))
     End Sub
 
 End Class

@@ -7,25 +7,7 @@ Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
 ''' <summary>The project's tracking-number and receipt code over the outside services: check digits, LabelPrintService.setTsuisekiNo
 ''' online (the center grants ranges and checks numbers), the receipt list and slip. Each test has a fresh database, center store and spool.</summary>
 Public Class ServicesTests
-    Implements IDisposable
-
-    Public Sub New()
-        SystemContext.Initialize()
-        Dim name As String = Guid.NewGuid().ToString("N")
-        SystemContext.SysInfo.DatabaseFile = Path.Combine(Path.GetTempPath(), "services-" & name & ".db")
-        SystemContext.SysInfo.CenterStore = Path.Combine(Path.GetTempPath(), "center-" & name & ".db")
-        SystemContext.SysInfo.SpoolFolder = Path.Combine(Path.GetTempPath(), "spool-" & name)
-        SystemContext.ComMemberID = "M0001"
-        SystemContext.LoginGroupID = "G01"
-        SystemContext.LoginUserID = "U0001"
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        DataAccess.GetInstance().Dispose()
-        File.Delete(SystemContext.SysInfo.DatabaseFile)
-        File.Delete(SystemContext.SysInfo.CenterStore)
-        If Directory.Exists(SystemContext.SysInfo.SpoolFolder) Then Directory.Delete(SystemContext.SysInfo.SpoolFolder, True)
-    End Sub
+    Inherits FreshDatabase
 
     <Theory>
     <InlineData("0", 12345, 12345)>
@@ -43,12 +25,6 @@ Public Class ServicesTests
     <Fact>
     Public Sub AddDigit_RefusesAnUnknownKind()
         Assert.Throws(Of ApplicationException)(Function() ItemLabelPrintProcessor.AddDigit(100, "5"))
-    End Sub
-
-    Private Shared Sub Execute(sql As String)
-        Using query = DataAccess.GetInstance().CreatePreparedQuery(sql)
-            query.ExecuteNoQuery()
-        End Using
     End Sub
 
     ''' <summary>Online (env_kbn 0) parcel rows (yubin_sbt 0: code type 01, product 101) without numbers.</summary>

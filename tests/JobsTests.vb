@@ -286,4 +286,25 @@ Public Class JobsTests
         End Using
     End Sub
 
+    <Theory>
+    <InlineData(True, "01234567890123456", "123456789012345678901234567890123456789")>
+    <InlineData(False, "99999999999900000", "000000123451234567000000009999999999997")>
+    Public Sub OcrCopyTest_PutsTheSampleValuesOnThePaymentSlip_WhenChecked(checked As Boolean, customerCd As String, ocr1 As String)
+        Execute("update T070DpcPlnTrxHer_1 set print_no = '1100521' where kanri_no = 'P0101'")
+        Dim texts As New Dictionary(Of String, String)
+        Using form = Dialog("1100521"), driver As New DialogDriver
+            C(form, "OcrCopyTest").Checked = checked
+            DialogDriver.WhenShown(Of PrintPreviewForm)(
+                Sub(viewer)
+                    Dim pages = DirectCast(GetType(PrintPreviewForm).GetField("_pages", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(viewer), IEnumerable(Of DataDynamics.ActiveReports.Document.Page))
+                    For Each box In pages(0).Controls.OfType(Of DataDynamics.ActiveReports.TextBox)()
+                        texts(box.Name) = box.Text
+                    Next
+                    viewer.Close()
+                End Sub)
+            C(form, "previewCommand").PerformClick()
+        End Using
+        Assert.Equal({customerCd, ocr1}, {texts("txtOkyakusamaCd"), texts("txtOcrCd1")})
+    End Sub
+
 End Class

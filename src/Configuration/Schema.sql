@@ -5,10 +5,12 @@
 -- Seed context: member 'M0001', PC '01' (Settings.XML ComPcID), group 'G01', user 'U0001', machine 'MACHINE01'
 -- (PrintTestForm stores a blank group as ' ', which matches no seed row: enter G01).
 -- Report codes: '1100001' (plain report), '1100570' (no-COD report), '1100783001'..'1100783003' (security-mark
--- reports); each has a label config, a report definition with report_file_nm '<report code>.rpx' (under
--- printform/org), a ledger-sheet row (1100001: 4 labels per sheet, start position selectable; the others 1) and a
--- printer setting (LabelPrinter1 Tray1 for 1100001, LabelPrinter2 Tray1 for 1100570, LabelPrinter1 Tray2 for the
--- security-mark reports; tray_cd is the tray's index in Settings.XML).
+-- reports), '1100521' (ittai report with a payment slip: ittai_paid_kbn '1'; the slip's OCR lines and barcode take
+-- the user's haraikomi_ent_cd / haraikomi_kanri_cd; the dialog offers the OCR copy test for it); each has a label
+-- config, a report definition with report_file_nm '<report code>.rpx' (under printform/org), a ledger-sheet row
+-- (1100001: 4 labels per sheet, start position selectable; the others 1) and a printer setting (LabelPrinter1 Tray1
+-- for 1100001 and 1100521, LabelPrinter2 Tray1 for 1100570, LabelPrinter1 Tray2 for the security-mark reports;
+-- tray_cd is the tray's index in Settings.XML).
 -- Tracking numbers: yubin_sbt '0' with no other attribute maps to TsuisekiNoShikibetsuCD '01' / KamotsuShohinCD '101',
 -- whose range is 10000000000-10000000999.
 
@@ -177,18 +179,19 @@ CREATE TABLE T030CliPreGrantPoMst (
     PckPkgIptPtnCod TEXT, PRIMARY KEY (EntCod, BesCod, Dep001Cod, Dep002Cod, SeqCod, LbrCorCod, LbrOBsCod));
 
 -- Master data of a first run.
-INSERT INTO T070UsrLinMst VALUES ('M0001', '01', 'G01', 'U0001', '', '0', 'ラベル印刷センター', '', '0', '', '', '',
-    '', '0', 0, '1', '0', '0');
+INSERT INTO T070UsrLinMst VALUES ('M0001', '01', 'G01', 'U0001', '', '0', 'ラベル印刷センター', '', '0', '12345',
+    '1234567', '中央郵便局', '0120-000-000', '0', 0, '1', '0', '0');
 INSERT INTO T070MemberDic VALUES ('M0001', '1', '1');
 INSERT INTO T070PodStg VALUES ('M0001', '01', '0', 'ラベル印刷センター', '00100', '1', '12345', '', '', '', 'ラベルインサツ',
     '', '0', '9900', 'ゆうちょ銀行', '1', '1', '1234567', '019', '〇一九店');
 INSERT INTO T070SysControl VALUES ('M0001', '01', '0');
 INSERT INTO T070DefLdgShtMst VALUES ('1100001', '送り状', 4, '1'), ('1100570', '送り状（代引なし）', 1, '0'),
     ('1100783001', 'セキュリティ送り状1', 1, '0'), ('1100783002', 'セキュリティ送り状2', 1, '0'),
-    ('1100783003', 'セキュリティ送り状3', 1, '0');
+    ('1100783003', 'セキュリティ送り状3', 1, '0'), ('1100521', '一体型送り状（払込票）', 1, '0');
 INSERT INTO T070PrtLblCnfMst
     SELECT 'M0001', '01', 'G01', 'U0001', comprint_no, '0', '4-4-4', '12', '7', '1', '0', '0', '0', '0', '0'
     FROM T070DefLdgShtMst;
+UPDATE T070PrtLblCnfMst SET ittai_paid_kbn = '1' WHERE comprint_no = '1100521';
 INSERT INTO T070SepDefLdgShtMstHer
     SELECT 'M0001', '01', 'G01', 'U0001', comprint_no, 0, 0, report_type_nm, comprint_no || '.rpx', '0', 1
     FROM T070DefLdgShtMst;

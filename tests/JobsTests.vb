@@ -134,11 +134,19 @@ Public Class JobsTests
         Execute("update T070SysControl set field11 = '" & field11 & "'")
     End Sub
 
-    <Fact>
-    Public Sub Print_HandEnteredNumbers_ContinueFromTheStartNumber()
+    <Theory>
+    <InlineData("", "", "100000000520", "100000000531")>
+    <InlineData("100000000516", "100000000903", "100000000903", "100000000914")>
+    Public Sub Print_HandEnteredNumbers_ContinueFromTheStartNumber_AndAfterThePaperEndFromTheNewStart(endNo As String, newStart As String, third As String, fourth As String)
         HandNumbered()
-        Printed("1100001", setUp:=Sub(f) C(f, "startTsuisekiNoText").Text = "100000000505")
-        Assert.Equal({"100000000505", "100000000516", "100000000520", "100000000531"}, Numbers())
+        Printed("1100001", setUp:=
+            Sub(f)
+                C(f, "startTsuisekiNoText").Text = "100000000505"
+                C(f, "paperEndCheckBox").Checked = endNo <> ""
+                C(f, "endTsuisekiNoText").Text = endNo
+                C(f, "newStartTsuisekiNoText").Text = newStart
+            End Sub)
+        Assert.Equal({"100000000505", "100000000516", third, fourth}, Numbers())
         Assert.Single(Pages())
     End Sub
 

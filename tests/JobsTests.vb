@@ -295,6 +295,19 @@ Public Class JobsTests
     End Sub
 
     <Theory>
+    <InlineData("", 4)>
+    <InlineData("P0002", 0)>
+    Public Sub Print_ByADestinationUserOnline_IsRefused_WhenAConsignmentSentToItWasDeleted(deleted As String, numbered As Integer)
+        Execute("update T070MemberDic set env_kbn = '0'")
+        Execute("insert into T070MemberHndlngPlcLnkageDic values ('M0002', 'M0001', '01', 'U0001')")
+        Execute("update T070DpcPlnTrxHer_1 set saki_com_member_id = 'M0001'")
+        Execute("update T070DpcPlnTrxHer_3 set del_kbn = '1' where kanri_no = '" & deleted & "'")
+        Dim messages = Printed("1100001")
+        Assert.Equal(deleted <> "", messages.Contains("削除されたデータが含まれているため、印刷できません。"))
+        Assert.Equal(numbered, Numbers().Count(Function(n) n <> ""))
+    End Sub
+
+    <Theory>
     <InlineData(True, "01234567890123456", "123456789012345678901234567890123456789")>
     <InlineData(False, "99999999999900000", "000000123451234567000000009999999999997")>
     Public Sub OcrCopyTest_PutsTheSampleValuesOnThePaymentSlip_WhenChecked(checked As Boolean, customerCd As String, ocr1 As String)

@@ -116,7 +116,7 @@ Public Class JobsTests
         Printed("1100001")
         Assert.Equal({"100000000004", "100000000015", "100000000026", "100000000030"}, Numbers())
         Assert.Equal({"10000000004"}, Column("select tsuiseki_no_now from T070TsuisekiNo"))
-        Assert.Equal(4, Column("select okuriprint_ymd from T070DpcPlnTrxHer_3 where okuriprint_ymd is not null and kanri_no like 'P000%'").Length)
+        Assert.Equal(4, Column("select okuriprint_ymd from T070DpcPlnTrxHer_3 where okuriprint_ymd is not null and kanri_no like 'P0000000000%'").Length)
         Assert.Equal({"LabelPrinter1/Tray1/page-0001.png"}, Pages())
     End Sub
 
@@ -231,7 +231,7 @@ Public Class JobsTests
 
     <Fact>
     Public Sub Print_WithADesignatedDeliveryDateBeforeToday_IsRefused()
-        Execute("update T070DpcPlnTrxHer_1 set haitatsushitei_ymd = '" & Date.Today.AddDays(-1).ToString("yyyyMMdd") & "' where kanri_no = 'P0002'")
+        Execute("update T070DpcPlnTrxHer_1 set haitatsushitei_ymd = '" & Date.Today.AddDays(-1).ToString("yyyyMMdd") & "' where kanri_no = 'P00000000002'")
         Assert.Equal({"配達指定日が過去の日付のデータがあるため、印刷できません。"}, Printed("1100001"))
         Assert.Empty(Pages())
         Assert.All(Numbers(), Sub(n) Assert.Equal("", n))
@@ -264,10 +264,10 @@ Public Class JobsTests
     <Fact>
     Public Sub Print_RegisteredParcels_AsksForTheReceiptList_AndRecordsItsId()
         Execute("insert into T070ConvrnPslClaCgoPdt select '1', horei_sbt, motochaku_sbt, daibiki_sbt, '1', yupack_oufuk_kbn, kukoriyo_kbn, leisure_kbn, over_25kg_kbn, haitatsu_zon_shiteiyubin_sbt, haitatsushitei_sbt, haitatsushitei_yobi_sbt, jigyoshoshishobako_kbn, daibiki_matome_kbn, yumail_spsiyo_kbn, label_print_shohin_cd, tsuiseki_no_shikibetsu_cd, no_shohin_cd, yuubin_bunrui_cd from T070ConvrnPslClaCgoPdt")
-        Execute("update T070DpcPlnTrxHer_2 set yubin_sbt = '1', kakitome_security_sbt = '1' where kanri_no = 'P0001'")
+        Execute("update T070DpcPlnTrxHer_2 set yubin_sbt = '1', kakitome_security_sbt = '1' where kanri_no = 'P00000000001'")
         Dim messages = Printed("1100001")
         Assert.Contains(messages, Function(m) m.Contains("差出票"))
-        Assert.Equal({"M000100000001"}, Column("select juryosyo_id from T070DpcPlnTrxHer_3 where kanri_no = 'P0001'"))
+        Assert.Equal({"M000100000001"}, Column("select juryosyo_id from T070DpcPlnTrxHer_3 where kanri_no = 'P00000000001'"))
         Assert.Equal(2, Pages().Length) ' the labels and the receipt list
     End Sub
 
@@ -288,7 +288,7 @@ Public Class JobsTests
             Execute("update T070PrtLblCnfMst set ittai_picking_kbn = '1', ittai_paid_kbn = '1'")
             code = "1100001"
         End If
-        Execute("update T070DpcPlnTrxHer_1 set print_no = '" & code & "' where kanri_no = 'P0101'")
+        Execute("update T070DpcPlnTrxHer_1 set print_no = '" & code & "' where kanri_no = 'P00000000101'")
         Using form = Dialog(code), driver As New DialogDriver
             Assert.NotEqual(0, Viewed(Sub() C(form, "previewCommand").PerformClick()))
         End Using
@@ -296,7 +296,7 @@ Public Class JobsTests
 
     <Theory>
     <InlineData("", 4)>
-    <InlineData("P0002", 0)>
+    <InlineData("P00000000002", 0)>
     Public Sub Print_ByADestinationUserOnline_IsRefused_WhenAConsignmentSentToItWasDeleted(deleted As String, numbered As Integer)
         Execute("update T070MemberDic set env_kbn = '0'")
         Execute("insert into T070MemberHndlngPlcLnkageDic values ('M0002', 'M0001', '01', 'U0001')")
@@ -311,7 +311,7 @@ Public Class JobsTests
     <InlineData(True, "01234567890123456", "123456789012345678901234567890123456789")>
     <InlineData(False, "99999999999900000", "000000123451234567000000009999999999997")>
     Public Sub OcrCopyTest_PutsTheSampleValuesOnThePaymentSlip_WhenChecked(checked As Boolean, customerCd As String, ocr1 As String)
-        Execute("update T070DpcPlnTrxHer_1 set print_no = '1100521' where kanri_no = 'P0101'")
+        Execute("update T070DpcPlnTrxHer_1 set print_no = '1100521' where kanri_no = 'P00000000101'")
         Dim texts As New Dictionary(Of String, String)
         Using form = Dialog("1100521"), driver As New DialogDriver
             C(form, "OcrCopyTest").Checked = checked

@@ -17,10 +17,13 @@ Module Program
             Return
         End If
 
+        Dim conditions As New List(Of String) From {
+            "T070DpcPlnTrxHer_1.login_user_id = " & SqlHelper.GetSqlCharForString(args(2)),
+            "T070DpcPlnTrxHer_1.print_no = " & SqlHelper.GetSqlCharForString(comPrintNo)}
+        ' A reprint offers printed rows only, as the product's own reprint list does.
+        If switch = "/reprint" Then conditions.Add("T070DpcPlnTrxHer_3.okuriprint_ymd is not null")
         Dim data As DataTable = Nothing
-        If Not EntT070DpcPlnTrxHer.SelectTransactionData(data,
-                "T070DpcPlnTrxHer_1.login_user_id = " & SqlHelper.GetSqlCharForString(args(2)),
-                "T070DpcPlnTrxHer_1.print_no = " & SqlHelper.GetSqlCharForString(comPrintNo)) Then
+        If Not EntT070DpcPlnTrxHer.SelectTransactionData(data, conditions.ToArray()) Then
             MessageBox.Show("No plan rows for " & args(2) & " / " & comPrintNo)
             Return
         End If

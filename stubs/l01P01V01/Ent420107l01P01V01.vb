@@ -10,7 +10,7 @@ Namespace Global.jp.pelrora.LabelPrintClient.l01P01V01
     Public Class Ent420107l01P01V01
 
         ''' <summary>
-        ''' One line per key row: line number, receipt ID, tracking number (from tsuisekiNoTable), and
+        ''' One line per key row: line number, receipt ID and tracking number (from tsuisekiNoTable), and
         ''' the receiver and registered-mail kind of the member's plan row; in the order of sortTable
         ''' (column, asc/desc).
         ''' </summary>
@@ -34,7 +34,9 @@ Namespace Global.jp.pelrora.LabelPrintClient.l01P01V01
                     query.Fill(plan)
                 End Using
                 Dim numbers As DataRow() = tsuisekiNoTable.Select("kanri_no = '" & kanriNo.Replace("'", "''") & "'")
-                lines.Rows.Add(juryoshoID, kanriNo, If(numbers.Length > 0, numbers(0)("tsuiseki_no").ToString, key("tsuiseki_no").ToString),
+                ' Each line shows its own row's receipt ID; the argument stands for a row that has none.
+                Dim lineId As String = If(numbers.Length > 0, numbers(0)("juryosyo_id").ToString, String.Empty)
+                lines.Rows.Add(If(lineId = String.Empty, juryoshoID, lineId), kanriNo, If(numbers.Length > 0, numbers(0)("tsuiseki_no").ToString, key("tsuiseki_no").ToString),
                                If(plan.Rows.Count > 0, plan.Rows(0)(0), Nothing), If(plan.Rows.Count > 0, plan.Rows(0)(1), Nothing), If(plan.Rows.Count > 0, plan.Rows(0)(2), Nothing))
             Next
             Dim view As New DataView(lines) With {.Sort = String.Join(", ", sortTable.Rows.Cast(Of DataRow)().Select(Function(r) r("column").ToString & " " & r("sort").ToString))}

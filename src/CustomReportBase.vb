@@ -105,7 +105,7 @@ Public Class CustomReportBase
                     '背景画像
                     Dim target As DataDynamics.ActiveReports.Picture = DirectCast(detailControl, DataDynamics.ActiveReports.Picture)
                     '通常時には非表示にしておく
-                    target.Visible = Not _ShowBackgroundImage
+                    target.Visible = _ShowBackgroundImage
                     ' Every Picture gets this visibility, but only the last Picture in the
                     ' detail is kept as the background image.
                     _BackgroundImage = target

@@ -378,6 +378,10 @@ Public Class EntT070DpcPlnTrxHer
         Catch ex As Exception
             ' Errors are passed to the caller without logging here.
             Throw ex
+        Finally
+            If prepared IsNot Nothing Then
+                prepared.Close()
+            End If
         End Try
     End Sub
  

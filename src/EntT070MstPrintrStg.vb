@@ -19,7 +19,7 @@ Friend Class EntT070MstPrintrStg
                                                                ByVal comPrintEdaNo As String) As DataTable
         Dim result As DataTable
         Dim sql As String = SelectPrinterSettingDataSql(comPrintNo, comPrintEdaNo)
-        result = FillData(sql)
+        result = FillData(sql, comPrintEdaNo)
         Return result
     End Function
 
@@ -63,6 +63,7 @@ Friend Class EntT070MstPrintrStg
             sql.AppendLine(" and prt.machine_id = " + SqlHelper.GetSqlCharForString(My.Computer.Name))
         End If
         sql.Append(" and prt.comprint_no = " + SqlHelper.GetSqlCharForString(comPrintNo))
+        sql.Append(" and prt.comprint_eda_no = :comprint_eda_no")
 
         Return sql.ToString()
     End Function
@@ -72,9 +73,10 @@ Friend Class EntT070MstPrintrStg
     ''' データセット作成
     ''' </summary>
     ''' <param name="sql">SQL文</param>
+    ''' <param name="comPrintEdaNo">帳票枝番</param>
     ''' <returns>データセット</returns>
     ''' <remarks>SQLより情報を取得し、データセットを返す</remarks>
-    Private Shared Function FillData(ByVal sql As String) As DataTable
+    Private Shared Function FillData(ByVal sql As String, ByVal comPrintEdaNo As String) As DataTable
         Dim result As DataTable = Nothing
         'INSTANCE取得
         Dim accessor As DataAccess = Nothing
@@ -83,6 +85,7 @@ Friend Class EntT070MstPrintrStg
         Using prepared As PreparedQuery = accessor.CreatePreparedQuery(sql)
             Try
                 Dim data = New DataTable()
+                prepared.SetInt("comprint_eda_no", CInt(comPrintEdaNo))
                 prepared.Fill(data)
                 ' The result is named after the table so callers can tell it apart. Query errors
                 ' are not caught here and reach the caller.

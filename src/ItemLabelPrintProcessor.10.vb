@@ -28,8 +28,7 @@ Partial Public Class ItemLabelPrintProcessor
         'レイヤの設定
         Dim Layer As DataAccess = Nothing
 
-        ' Any exception ends processing. The copy is then returned with the rows done so far,
-        ' and AcceptChanges is not called.
+        ' Any exception ends processing and is passed to the caller.
         Try
             'レイヤの設定
             Layer = DataAccess.GetInstance()
@@ -249,7 +248,7 @@ Partial Public Class ItemLabelPrintProcessor
             ' changes.
             strcRetDT.AcceptChanges()
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return strcRetDT
@@ -292,7 +291,7 @@ Partial Public Class ItemLabelPrintProcessor
 
             strcRetDT.AcceptChanges()
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return strcRetDT

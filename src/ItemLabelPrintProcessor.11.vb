@@ -92,6 +92,9 @@ Partial Public Class ItemLabelPrintProcessor
                     End If
                 End If
             Next
+            ' A bundle without a parent number fails the whole setting, so the second pass is
+            ' not run.
+            If Not result Then Return result
 
             ' This second pass covers only rows without syuyaku_kanri_no and groups them by
             ' yuso_kosu_syuyaku_no, so no row is handled by both passes.

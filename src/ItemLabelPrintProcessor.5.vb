@@ -304,10 +304,9 @@ Partial Public Class ItemLabelPrintProcessor
 
         ' 依頼主電話番号 : 顧客　マスター．電話等の番号/kokyaku_tel
         ' 数字を一枠ずつ                                                         
-        keyString = row("kokyaku_tel").Replace("-", "").Replace("(", "").Replace(")", "").trim
+        keyString = row("kokyaku_tel").ToString.Replace("-", "").Replace("(", "").Replace(")", "").trim
         ' flg holds the character count after hyphens and parentheses are removed, so
-        ' "03-1234-5678" leaves "0312345678", 10 characters. row("kokyaku_tel") is called
-        ' late-bound, so it must hold a string, because DBNull has no Replace.
+        ' "03-1234-5678" leaves "0312345678", 10 characters. DBNull gives an empty string.
         flg = keyString.Length
         If flg > 0 Then
             For i As Integer = 0 To keyString.Length - 1

@@ -59,8 +59,8 @@ Partial Public Class ItemLabelPrintProcessor
         Dim result As String = String.Empty
         Dim t As DataTable = Nothing
 
-        ' Tables are cached in codeSet by syscode1 and shared with GetCodeName2. Whichever
-        ' method first loads a syscode1 decides which rows both methods will search.
+        ' Tables are cached in codeSet by syscode1. GetCodeName2 caches its full lists under
+        ' another name, so the two methods never search each other's rows.
         If codeSet.Tables.Contains(syscode1) Then
             t = codeSet.Tables(syscode1)
         Else
@@ -88,13 +88,11 @@ Partial Public Class ItemLabelPrintProcessor
         Dim result As String = String.Empty
         Dim t As DataTable = Nothing
 
-        If codeSet.Tables.Contains(syscode1) Then
-            t = codeSet.Tables(syscode1)
+        If codeSet.Tables.Contains(syscode1 & "_all") Then
+            t = codeSet.Tables(syscode1 & "_all")
         Else
-            ' If GetCodeName has already cached this syscode1, its table is used instead of
-            ' the GetCodeListAll result.
             Dim dt As DataTable = CodeMaster.GetCodeListAll(syscode1)
-            dt.TableName = syscode1
+            dt.TableName = syscode1 & "_all"
             codeSet.Tables.Add(dt)
             codeSet.AcceptChanges()
             t = dt
@@ -370,7 +368,7 @@ Partial Public Class ItemLabelPrintProcessor
                                                         "daibiki_shinadai_kingaku", "daibiki_shinashohizei_kingaku", "daibiki_shinakazei_kingaku", "daibiki_matome_kbn", "hikikaekin_syuyaku_kbn").Copy()
                                     If Not kosuData Is Nothing AndAlso kosuData.Rows.Count > 0 Then
                                         sortData = From row In kosuData _
-                                                    Where row("kanri_no") = targetKanriNo _
+                                                    Where row("kanri_no").ToString.TrimEnd = targetKanriNo _
                                                     Select row
                                     End If
                                 End If

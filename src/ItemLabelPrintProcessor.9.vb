@@ -123,7 +123,7 @@ Partial Public Class ItemLabelPrintProcessor
 
                 'ソート
                 print_itt_tbl = (From row In itt_dt.Rows Order By row.Item("shohin_cd").ToString, row.Item("shohin_nm").ToString, _
-                                 row.Item("shohin_tanka").ToString, row.Item("shohin_biko01").ToString, row.Item("tax_rate_kbn") _
+                                 row.Item("shohin_tanka").ToString, row.Item("shohin_biko01").ToString, row.Item("tax_rate_kbn").ToString _
                                  Select row).ToList
                 sum_row = Nothing
                 before_itt_str = String.Empty
@@ -436,12 +436,11 @@ Partial Public Class ItemLabelPrintProcessor
             print_srt_dt.Clear()
 
         Catch ex As Exception
-
+            Throw
         End Try
 
-        ' The Catch is empty. Whatever happens in the Try, the copy is returned as edited so
-        ' far, and rows marked for deletion stay in it if the failure came before the removal
-        ' loop.
+        ' Any exception in the Try is passed to the caller, so only a completed copy is
+        ' returned.
         Return dt
 
     End Function

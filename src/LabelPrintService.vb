@@ -1204,7 +1204,8 @@ Public Class LabelPrintService
             Dim tsuisekiHash As Dictionary(Of String, DataRow)
             Do
                 Accesser.BeginTransaction()
-                Dim rows As DataRow() = data.Select("(tsuiseki_no is null or (tsuiseki_no is not null and trim(tsuiseki_no) = '')) and TsuisekiNoShikibetsuCD = '" & TsuisekiNoShikibetsuCD & "' and KamotsuShohinCD = '" & KamotsuShohinCD & "'")
+                Dim rows As DataRow() = data.Select("(tsuiseki_no is null or (tsuiseki_no is not null and trim(tsuiseki_no) = '')) and TsuisekiNoShikibetsuCD = '" & TsuisekiNoShikibetsuCD & "' and KamotsuShohinCD = '" & KamotsuShohinCD & "'") _
+                    .Where(Function(row) kanriNoList.Contains(Core.ReplaceNullValueAsString(row("kanri_no"), String.Empty))).ToArray()
                 Dim rowCount = rows.Length
 
                 ' 追跡番号を採番

@@ -66,10 +66,10 @@ Public Class NoDaibikiReport
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     Private Sub DetailBeforePrintAction(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' Both are hidden before every detail prints. messageText is skipped when FindObject
-        ' returned Nothing.
+        ' Before every detail prints, the white shape is shown over its area and the message is
+        ' hidden. messageText is skipped when FindObject returned Nothing.
         If Me.whiteshape IsNot Nothing Then
-            Me.whiteshape.Visible = False
+            Me.whiteshape.Visible = True
         End If
 
         If Me.messageText IsNot Nothing Then

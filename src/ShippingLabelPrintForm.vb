@@ -327,8 +327,8 @@ Public Class ShippingLabelPrintForm
 
             Dim FutyouKosuList As Boolean = False
             Dim dt As DataTable = PrintLabelConfigEntity.SelectData(ComPrintNo)
-            Dim ittaiPickingKbn As String = Utility.Core.ReplaceNullValueAsString(dt.Rows(0).Item("ittai_picking_kbn"), String.Empty)
-            Dim ittaiPaidKbn As String = Utility.Core.ReplaceNullValueAsString(dt.Rows(0).Item("ittai_paid_kbn"), String.Empty)
+            Dim ittaiPickingKbn As String = Utility.Core.ReplaceNullValueAsString(If(dt.Rows.Count > 0, dt.Rows(0).Item("ittai_picking_kbn"), Nothing), String.Empty)
+            Dim ittaiPaidKbn As String = Utility.Core.ReplaceNullValueAsString(If(dt.Rows.Count > 0, dt.Rows(0).Item("ittai_paid_kbn"), Nothing), String.Empty)
 
             If ittaiPickingKbn.Equals("1") Or ittaiPaidKbn.Equals("1") Then '一体伝票区分 ⇒一体ピッキングリスト区分
                 '一体伝票区分または一体支払区分の場合、一体伝票に出力する件数を取得する
@@ -718,8 +718,9 @@ Public Class ShippingLabelPrintForm
                 _pisPreview = isPreview
                 ' "printStart" must match the switch tested in ProcessWithWaitingForm, or nothing
                 ' is printed.
-                Dim form As WaitingForm = New WaitingForm(Me, "printStart")
-                form.ShowDialog()
+                Using form As WaitingForm = New WaitingForm(Me, "printStart")
+                    form.ShowDialog()
+                End Using
                 If isPreview AndAlso Not svc._report Is Nothing Then
                     ''帳票クラスのレポート部品を使用しプレビュー処理を行う
                     Z01I01V01.Forms.PrintPreviewForm.ShowViewer(svc._report)
@@ -733,7 +734,7 @@ Public Class ShippingLabelPrintForm
                 End If
             End If
 
-            If Not isPreview AndAlso Not RePrint Then
+            If Not isPreview AndAlso Not RePrint AndAlso dgr = DialogResult.Yes Then
                 If SyukaSakiUser Then
                     EntT070DpcPlnTrxHer.ClearRenkeiSoshin(PrintData)
                 End If

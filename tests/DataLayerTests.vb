@@ -116,7 +116,9 @@ Public Class DataLayerTests
     End Sub
 
     <Fact>
-    Public Sub SelectPrinterSettingData_GivesThePrinterAndTrayOfTheReport()
+    Public Sub SelectPrinterSettingData_GivesThePrinterAndTrayOfTheReportAndBranch()
+        Execute("insert into T070MstPrintrStg select com_member_id, com_pc_id, login_group_id, login_user_id, machine_id, comprint_no, 1, 'LabelPrinter2', '0', 'Tray1', 0, 0, ins_ymd, upd_ymd from T070MstPrintrStg where comprint_no = '1100783002'")
+        Assert.Equal({"LabelPrinter2"}, EntT070MstPrintrStg.SelectPrinterSettingData("1100783002", "1").AsEnumerable().Select(Function(r) r("printer_nm").ToString()).ToArray())
         Dim setting = EntT070MstPrintrStg.SelectPrinterSettingData("1100783002", "0").Rows(0)
         Assert.Equal({"LabelPrinter1", "1", "Tray2"}, {setting("printer_nm"), setting("tray_cd"), setting("tray_nm")})
         Assert.Contains(T070MstPrintrStg.GetPrinterList().AsEnumerable(), Function(r) r("printer_nm").Equals("LabelPrinter1") AndAlso r("tray_cd").Equals("1") AndAlso r("tray_nm").Equals("Tray2"))

@@ -9,9 +9,12 @@ Friend NotInheritable Class DialogDriver
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly m_Timer As New Timer With {.Interval = 50}
     Private ReadOnly m_Answered As New HashSet(Of Form)
+    Private ReadOnly m_AnswerNo As Boolean
 
-    ''' <summary>Answers every message box shown while this lives with its first button (OK / Yes), recording its text.</summary>
-    Public Sub New()
+    ''' <summary>Answers every message box shown while this lives with its first button (OK / Yes), or with answerNo its
+    ''' last (OK / No), recording its text.</summary>
+    Public Sub New(Optional answerNo As Boolean = False)
+        m_AnswerNo = answerNo
         AddHandler m_Timer.Tick, AddressOf AnswerMessageBoxes
         m_Timer.Start()
     End Sub
@@ -34,7 +37,8 @@ Friend NotInheritable Class DialogDriver
         For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm").ToList()
             If Not m_Answered.Add(box) Then Continue For
             Messages.Add(CStr(Field(box, "msgbox_text")))
-            DirectCast(Field(box, "buttons"), Button()).First(Function(b) b IsNot Nothing).PerformClick()
+            Dim buttons = DirectCast(Field(box, "buttons"), Button()).Where(Function(b) b IsNot Nothing)
+            Call If(m_AnswerNo, buttons.Last(), buttons.First()).PerformClick()
         Next
     End Sub
 

@@ -102,6 +102,14 @@ Public Class JobsTests
     End Sub
 
     <Fact>
+    Public Sub OpenDialog_ForAReportWithoutLabelConfig_ShowsItsCounts()
+        Execute("delete from T070PrtLblCnfMst")
+        Using form = Dialog("1100001")
+            Assert.Equal({"1枚", "4件"}, {C(form, "printCntLabel").Text, C(form, "dataCntLabel").Text})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Preview_ShowsTheLabels_WithoutNumbersOrPrintingOrTouchingThePlanRows()
         Using form = Dialog("1100001"), driver As New DialogDriver
             Assert.Equal(1, Viewed(Sub() C(form, "previewCommand").PerformClick()))
@@ -305,6 +313,18 @@ Public Class JobsTests
         Dim messages = Printed("1100001")
         Assert.Equal(deleted <> "", messages.Contains("削除されたデータが含まれているため、印刷できません。"))
         Assert.Equal(numbered, Numbers().Count(Function(n) n <> ""))
+    End Sub
+
+    <Fact>
+    Public Sub Print_ByADestinationUser_AnsweredNo_KeepsTheLinkSendDates()
+        Execute("insert into T070MemberHndlngPlcLnkageDic values ('M0002', 'M0001', '01', 'U0001')")
+        Execute("update T070DpcPlnTrxHer_1 set saki_com_member_id = 'M0001'")
+        Execute("update T070DpcPlnTrxHer_3 set saki_renkeisoshin_ymd = '2024/05/01 09:00:00'")
+        Using form = Dialog("1100001"), driver As New DialogDriver(answerNo:=True)
+            C(form, "printCommand").PerformClick()
+        End Using
+        Assert.Equal(4, Column("select saki_renkeisoshin_ymd from T070DpcPlnTrxHer_3 where saki_renkeisoshin_ymd is not null and kanri_no like 'P0000000000%'").Length)
+        Assert.Empty(Pages())
     End Sub
 
     <Theory>

@@ -74,11 +74,12 @@ Public Class PrintServiceTests
     End Function
 
     <Theory>
-    <InlineData(False, "P1|3|1 P2|3|2 P3|3|3 S2|2|1 S1|2|2")>
+    <InlineData(False, "W  |1|1 P1|3|1 P2|3|2 P3|3|3 S2|2|1 S1|2|2")>
     <InlineData(True, "X|1|1")>
     Public Sub SetItemCnt_NumbersThePiecesOfEachParcel_AndKeepsOnlyLiveRowsOfThePrintState(reprint As Boolean, expected As String)
-        ' A three-piece parcel (P*), an aggregated consignment of two (S*), a printed parcel and a deleted one.
-        For Each plan In {"P3|3|Y1|", "P1|1|Y1|", "P2|2|Y1|", "S1|2||A1", "S2|1||A1", "X|1||", "Z|1||"}
+        ' A three-piece parcel (P*), an aggregated consignment of two (S*), a printed parcel, a deleted one and a
+        ' kanri_no padded with spaces.
+        For Each plan In {"P3|3|Y1|", "P1|1|Y1|", "P2|2|Y1|", "S1|2||A1", "S2|1||A1", "X|1||", "Z|1||", "W  |1||"}
             Dim v = plan.Split("|"c)
             AddPlan(v(0), 0)
             Execute(String.Format("update T070DpcPlnTrxHer_2 set yuso_kosu = {1}, yuso_kosu_eda_no = '{2}', yuso_kosu_syuyaku_no = '{3}', syuyaku_kanri_no = '{4}' where kanri_no = '{0}'",
@@ -157,6 +158,32 @@ Public Class PrintServiceTests
         Assert.Equal({"0|品1|品10|7800|4200|3600|638", "1|品11|品12|7800|4200|3600|638"},
                      rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r("ittai_seikyuprint_flg"), r("ittai_shohin_nm1"), r(If(r("ittai_seikyuprint_flg") = "0", "ittai_shohin_nm10", "ittai_shohin_nm2")),
                                                                            r("ittai_seikyugoukei_amt"), r("ittai_percent8_goukei_amt"), r("ittai_percent10_goukei_amt"), r("ittai_seikyushohizei_amt"))).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub IttaiControl_PassesAFailureOn_InsteadOfAPartlyEditedTable()
+        AddPlan("K1", 1, "品")
+        WritePrintWork()
+
+        Dim failure = Assert.Throws(Of Reflection.TargetInvocationException)(Function() PrintoutStep("IttaiControl", PrintTable(True)))
+        Assert.IsType(Of FormatException)(failure.InnerException)
+    End Sub
+
+    <Fact>
+    Public Sub SetDaihyoTsuisekiNo_FailsForABundleWithoutAParentNumber_WhateverALaterBundleGives()
+        Dim data As New DataTable
+        For Each columnName In {"syuyaku_kanri_no", "yuso_kosu_syuyaku_no", "yuso_kosu_eda_no", "yubin_sbt", "tsuiseki_no", "daihyo_tsuiseki_no", "todoke_kokyaku1_nm", "todoke_kokyaku2_nm"}
+            data.Columns.Add(columnName)
+        Next
+        ' A consignment whose first piece has no number yet, then a parcel of two whose first piece has one.
+        data.Rows.Add("A1", "", "1", "0", "", "-", "郵便", "太郎")
+        data.Rows.Add("A1", "", "2", "0", "", "-", "郵便", "太郎")
+        data.Rows.Add("", "Y1", "1", "0", "100000000004", "-", "配達", "花子")
+        data.Rows.Add("", "Y1", "2", "0", "100000000015", "-", "配達", "花子")
+        Dim name As String = Nothing
+
+        Assert.False(New LabelPrintService(DataAccess.GetInstance()).SetDaihyoTsuisekiNo(data, name))
+        Assert.Equal("郵便　太郎", name)
     End Sub
 
 End Class

@@ -69,8 +69,9 @@ Public Class ReportTests
     <Theory>
     <InlineData(False, 0.5F)>
     <InlineData(True, 0F)>
-    Public Sub MarginsShiftEveryControlButTheBackground_ForAPrintOnly(isPreview As Boolean, shift As Single)
-        Dim report As New CustomReportBase(_layout) With {.IsPreview = isPreview, .MarginTop = 0.5F, .MarginLeft = 0.5F}
+    Public Sub MarginsShiftEveryControlButTheBackground_ForAPrintOnly_AndTheBackgroundShowsInAPreviewOnly(isPreview As Boolean, shift As Single)
+        Assert.Equal(If(isPreview, 1, 0), Named(RunOver(New CustomReportBase(_layout, isPreview), {"a", False, ""})(0), "Picture1").Count())
+        Dim report As New CustomReportBase(_layout) With {.IsPreview = isPreview, .ShowBackgroundImage = True, .MarginTop = 0.5F, .MarginLeft = 0.5F}
         Dim page = RunOver(report, {"a", False, ""})(0)
         Assert.Equal(0.1F + shift, Named(page, "txtName").Single().Left, 3)
         Assert.Equal(0.1F + shift, Named(page, "txtName").Single().Top, 3)
@@ -107,10 +108,12 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub NoDaibikiReportNeverPrintsItsMessage()
+    Public Sub NoDaibikiReportMasksItsAreaWhite_AndNeverPrintsItsMessage()
         Dim report = ReportFactory.createReport("1100570", Layout("1100570"))
         Assert.NotNull(report.FindObject("noDaibikiMessageText"))
-        Assert.Empty(Named(RunOver(report, {"a", False, ""})(0), "noDaibikiMessageText"))
+        Dim page = RunOver(report, {"a", False, ""})(0)
+        Assert.Empty(Named(page, "noDaibikiMessageText"))
+        Assert.Equal(Drawing.Color.White, page.Controls.OfType(Of Shape)().Single().BackColor)
     End Sub
 
     ''' <summary>printout with one printer settings row, printing two labels of the plain report.</summary>

@@ -28,14 +28,14 @@ Public Class ServicesTests
     End Sub
 
     ''' <summary>Online (env_kbn 0) parcel rows (yubin_sbt 0: code type 01, product 101) without numbers.</summary>
-    Private Shared Function SetNumbers(count As Integer) As DataTable
+    Private Shared Function SetNumbers(count As Integer, Optional lastYubinSbt As String = "0") As DataTable
         Execute("update T070MemberDic set env_kbn = '0'")
         Dim data As New DataTable
         For Each column As String In {"kanri_no", "tsuiseki_no", "tsuiseki_no_ymd", "print_no", "yubin_sbt", "horei_sbt", "motochaku_sbt", "daibiki_sbt", "kakitome_security_sbt"}
             data.Columns.Add(column)
         Next
         For i As Integer = 1 To count
-            data.Rows.Add("K" & i, Nothing, Nothing, "1100001", "0", "0", "0", "0", "0")
+            data.Rows.Add("K" & i, Nothing, Nothing, "1100001", If(i = count, lastYubinSbt, "0"), "0", "0", "0", "0")
         Next
         Dim message As String = String.Empty
         Assert.True(New LabelPrintService(DataAccess.GetInstance()).setTsuisekiNo(data, New TsuisekiNoInfo With {.DigitKind = "7"}, message), message)
@@ -51,6 +51,14 @@ Public Class ServicesTests
         Dim data = SetNumbers(2)
         Assert.Equal({"100000000004", "100000000015"}, data.AsEnumerable().Select(Function(r) r("tsuiseki_no").ToString()).ToArray())
         Assert.Equal({"10000000000"}, LiveRangeStarts())
+    End Sub
+
+    <Fact>
+    Public Sub SetTsuisekiNo_LeavesARowThatNeedsNoPayment_ToItsOwnRule()
+        ' yubin_sbt 1 (same codes) needs no payment, and the member's range allows it no numbers.
+        Execute("create temp table c as select * from T070ConvrnPslClaCgoPdt; update c set yubin_sbt = '1'; insert into T070ConvrnPslClaCgoPdt select * from c; update T070MemberTuisekiNoWaku set tsuiseki_no_kosu = 0")
+        Dim data = SetNumbers(2, "1")
+        Assert.Equal({"100000000004", ""}, data.AsEnumerable().Select(Function(r) r("tsuiseki_no").ToString()).ToArray())
     End Sub
 
     <Fact>

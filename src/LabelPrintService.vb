@@ -1148,7 +1148,7 @@ Public Class LabelPrintService
                 Dim kanriNoList As IEnumerable(Of String) = allInfo.Where(Function(item) item.TsuisekiNoShikibetsuCode = shikibetsuCD _
                                                                                       AndAlso item.KamotsuShohinCode = kamotsuCD _
                                                                                       AndAlso item.PaymentType = payType _
-                                                                                      ).OrderBy(Function(item) item.KanriNo).Select(Function(item) item.KanriNo)
+                                                                                      ).OrderBy(Function(item) item.KanriNo).Select(Function(item) item.KanriNo).ToList()
 
                 isResult = Me.setTsuisekiNo(data, info, shikibetsuCD, kamotsuCD, payType, kanriNoList, errorMessage)
 

@@ -13,7 +13,7 @@ Partial Public Class ItemLabelPrintProcessor
     ''' <param name="divideCount">分割数</param>
     ''' <remarks></remarks>
     Private Shared Sub createDivideDataColumn(ByVal dt As DataTable, ByVal columnname As String, ByVal divideCount As Integer)
-        ' Defaults the column type to String; naming matches the typed overload.
+        ' Defaults the column type to String.
         createDivideDataColumn(dt, columnname, divideCount, GetType(String))
     End Sub
 
@@ -23,9 +23,9 @@ Partial Public Class ItemLabelPrintProcessor
     ''' <param name="dt">入力データテーブル</param>
     ''' <param name="columnname">入力列名</param>
     ''' <param name="divideCount">分割数</param>
-    ''' <param name="t">列データ型</param>
+    ''' <param name="columnType">列データ型</param>
     ''' <remarks></remarks>
-    Private Shared Sub createDivideDataColumn(ByVal dt As DataTable, ByVal columnname As String, ByVal divideCount As Integer, ByVal t As Type)
+    Private Shared Sub createDivideDataColumn(ByVal dt As DataTable, ByVal columnname As String, ByVal divideCount As Integer, ByVal columnType As Type)
         Dim loopcount As Integer = 0
         ' Runs divideCount times, so zero or a negative count adds no columns.
         Do While loopcount <= divideCount - 1
@@ -33,7 +33,7 @@ Partial Public Class ItemLabelPrintProcessor
             Dim afterColumnName As String = String.Format("{0}_{1}", columnname, loopcount + 1)
             ' Columns.Add throws on an existing name, so repeating a base name fails and keeps the
             ' columns already added.
-            dt.Columns.Add(afterColumnName, t)
+            dt.Columns.Add(afterColumnName, columnType)
             loopcount += 1
         Loop
     End Sub
@@ -44,14 +44,14 @@ Partial Public Class ItemLabelPrintProcessor
     ''' <param name="dt">入力データテーブル</param>
     ''' <param name="columnname">入力列名</param>
     ''' <param name="divideCount">分割数</param>
-    ''' <param name="t">列データ型</param>
+    ''' <param name="columnType">列データ型</param>
     ''' <remarks></remarks>
-    Private Shared Sub createDivideDataColumn_Ittai(ByVal dt As DataTable, ByVal columnname As String, ByVal divideCount As Integer, ByVal t As Type)
+    Private Shared Sub createDivideDataColumn_Ittai(ByVal dt As DataTable, ByVal columnname As String, ByVal divideCount As Integer, ByVal columnType As Type)
         Dim loopcount As Integer = 0
         Do While loopcount <= divideCount - 1
             ' No separator here: "Qty" with 3 gives Qty1, Qty2, Qty3.
             Dim afterColumnName As String = String.Format("{0}{1}", columnname, loopcount + 1)
-            dt.Columns.Add(afterColumnName, t)
+            dt.Columns.Add(afterColumnName, columnType)
             loopcount += 1
         Loop
     End Sub

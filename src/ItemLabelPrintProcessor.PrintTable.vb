@@ -761,18 +761,18 @@ Partial Public Class ItemLabelPrintProcessor
         ' but no rows. If these columns were added to _baseTable instead, the second call
         ' would throw DuplicateNameException on "shohin_cd001", because the cache is not
         ' rebuilt.
-        Dim comp As DataTable = Nothing
+        Dim headerDefine As DataTable = Nothing
         ' configSet must hold a table under this name. The name lookup returns Nothing when
         ' the table is absent, and the Rows access on the next line then throws
         ' NullReferenceException.
-        comp = configSet.Tables.Item("T070SepDefLdgShtMstHer")
+        headerDefine = configSet.Tables.Item("T070SepDefLdgShtMstHer")
         ' Only item_cnt from the first row is read. An empty table falls back to one item
         ' line, the same as a value that does not parse.
-        If comp.Rows.Count > 0 Then
+        If headerDefine.Rows.Count > 0 Then
             ' A value that parses is used as it is, with no range check. A count of 0 or less
             ' adds no shohin columns at all. A count above 999 gives four-digit suffixes such
             ' as "shohin_cd1000".
-            If Not TryParse(Of Integer)(comp.Rows(0).Item("item_cnt").ToString, item_cnt) Then
+            If Not TryParse(Of Integer)(headerDefine.Rows(0).Item("item_cnt").ToString, item_cnt) Then
                 item_cnt = 1
             End If
         Else

@@ -134,14 +134,13 @@ Partial Public Class ItemLabelPrintProcessor
         Dim shohin_jyuryo_amn As Integer = CInt(SqlUtility.GetValue(Of String)(headerrow, "shohin_jyuryo_amn"))
 
         If yuben_sbt = "1" Then '陸事・・・送り状1以外は10KG以下とする
-            ' The lower bound is cPrintWorkDataMax (1000), so changing the batch size also moves
-            ' this weight threshold. field_yobi03 is set to "1" only for weights 1001 to 3000 here
-            ' and 1001 to 4000 below. Otherwise the column is left out of the update.
-            If shohin_jyuryo_amn > cPrintWorkDataMax AndAlso shohin_jyuryo_amn < 3001 Then
+            ' field_yobi03 is set to "1" only for weights 1001 to 3000 here and 1001 to 4000 below.
+            ' Otherwise the column is left out of the update.
+            If shohin_jyuryo_amn > 1000 AndAlso shohin_jyuryo_amn < 3001 Then
                 paramVars.Add(New ValueSet(Of String, Object)("field_yobi03", "1"))   ' 10キロ越え、30キロ以内
             End If
         ElseIf yuben_sbt = "3" Or yuben_sbt = "8" Then 'レタパかもめー
-            If shohin_jyuryo_amn > cPrintWorkDataMax AndAlso shohin_jyuryo_amn < 4001 Then
+            If shohin_jyuryo_amn > 1000 AndAlso shohin_jyuryo_amn < 4001 Then
                 paramVars.Add(New ValueSet(Of String, Object)("field_yobi03", "1"))   ' 10キロ越え、40キロ以内
             End If
         End If
@@ -170,7 +169,7 @@ Partial Public Class ItemLabelPrintProcessor
         Dim juryosyo_id As String = SqlUtility.GetValue(Of String)(headerrow, "juryosyo_id")
         If Not String.IsNullOrEmpty(juryosyo_id) Then
             paramVars.Add(New ValueSet(Of String, Object)("juryosyoprint_ymd", printYmd))
-            paramVars.Add(New ValueSet(Of String, Object)("juryosyo_id", SqlUtility.GetValue(Of String)(headerrow, "juryosyo_id")))
+            paramVars.Add(New ValueSet(Of String, Object)("juryosyo_id", juryosyo_id))
         End If
 
         ' "2" is written only when m_IfError is set and yubin_sbt is "0". Every other case writes
@@ -188,7 +187,7 @@ Partial Public Class ItemLabelPrintProcessor
         cvsHanbestuCode = SqlUtility.GetValue(Of String)(headerrow, "cvs_hanbetsu_cd")
         ' cvs_hanbetsu_cd is added only when empty, defaulting to "0". A non-empty value is not in
         ' the column list, so the stored value stays as it is.
-        If String.IsNullOrEmpty(cvsHanbestuCode) Or cvsHanbestuCode Is Nothing Then
+        If String.IsNullOrEmpty(cvsHanbestuCode) Then
             cvsHanbestuCode = "0"
             paramVars.Add(New ValueSet(Of String, Object)("cvs_hanbetsu_cd", cvsHanbestuCode))
         End If

@@ -24,8 +24,7 @@ Partial Public Class ItemLabelPrintProcessor
                                         ByVal tsuisekiNoLength As Integer, _
                                         ByVal isPreview As Boolean, PrintCustomerBarcode As Boolean)
 
-        Dim msg As String = String.Empty
-        Dim flg As Integer
+        Dim kokyakuTelLength As Integer
 
         '○共通項目
         printrow("receiver_kn_1") = row("receiver_kn_1")
@@ -84,7 +83,7 @@ Partial Public Class ItemLabelPrintProcessor
         ' 担当者 : スタッフ入力時(前回担当者値)/tanto_nm
         printrow("tanto_nm") = row("tanto_nm")
 
-        ' Every *_sign flag starts False here, and no line in this method sets one True.
+        ' Every *_sign flag starts False here; SetSignValue at the end of this method sets those that apply.
         printrow("inshi_sign") = False        ' 引き受け印さん用サイン対象の品物分の場合は"□"/inshi_sign
 
         ' 取扱支店 : 取扱支店名称コード⇒支店名称マスターより取得/toriatsukai_store
@@ -112,17 +111,17 @@ Partial Public Class ItemLabelPrintProcessor
         printrow("matome_payment_cd") = row("matome_payment_cd")
 
         ' 追跡番号関連の事前準備
-        Dim m_tsuiseki_format As DataTable
+        Dim labelConfig As DataTable
         ' Only the first row of T070PrtLblCnfMst is read, so the table must hold at least one row
         ' or Rows(0) throws. When its yobi5_kbn trims to "2" and this is not a preview, every
         ' tracking field is blanked. A preview always shows them.
-        m_tsuiseki_format = configSet.Tables("T070PrtLblCnfMst")
+        labelConfig = configSet.Tables("T070PrtLblCnfMst")
         ' 項目付加情報
         ' 1:表示する
         ' 2:通常時は非表示とする (1件印字時無印字) = OFFとする
         ' それ以外(空白):表示する
         ' OFFにする場合 isPreview = false 
-        If (m_tsuiseki_format.Rows(0).Item("yobi5_kbn").ToString.Trim.Equals("2") AndAlso _
+        If (labelConfig.Rows(0).Item("yobi5_kbn").ToString.Trim.Equals("2") AndAlso _
             isPreview = False) Then
             ' 追跡番号 : "配達・追跡管理/tracking_no
             printrow("tracking_no") = DBNull.Value
@@ -159,29 +158,26 @@ Partial Public Class ItemLabelPrintProcessor
             'フォーマットにハイフンが存在する場合は、ハイフンで区切られた各桁数で分割してセットする
             'フォーマットにハイフンが存在しない場合は、フォーマットの値を桁数としてセットする
             Dim positions() As Integer
-            Dim fgHyphenation As Boolean
             Dim nmNumber As Integer
             ' The format is split on hyphens into group widths, so "4-4-4" gives three parts and
             ' positions {4, 4, 4}. A format without a hyphen yields one part and takes the Else
             ' branch, where the whole format is read as a character count.
-            Dim wk() As String = tsuisekiNoFormat.Split("-"c)
+            Dim formatParts() As String = tsuisekiNoFormat.Split("-"c)
 
-            If wk.Length > 1 Then
+            If formatParts.Length > 1 Then
                 '追跡番号内の区切線の位置解析処理
-                fgHyphenation = True
-                ' ReDim takes the upper bound, so this makes wk.Length slots, one per group.
-                ReDim positions(wk.Length - 1)
-                For iDataFm As Integer = 0 To wk.Length - 1
+                ' ReDim takes the upper bound, so this makes formatParts.Length slots, one per group.
+                ReDim positions(formatParts.Length - 1)
+                For partIndex As Integer = 0 To formatParts.Length - 1
                     nmNumber = 0
                     ' NumberStyles.Any lets a part carry spaces, a sign or separators. An empty
                     ' part, as in "4--4", fails.
-                    If Integer.TryParse(wk(iDataFm), Globalization.NumberStyles.Any, _
+                    If Integer.TryParse(formatParts(partIndex), Globalization.NumberStyles.Any, _
                                         Globalization.CultureInfo.CurrentCulture, nmNumber) Then
-                        positions(iDataFm) = nmNumber
+                        positions(partIndex) = nmNumber
                     Else
                         ' Parsing stops at the first part that is not a number, and the slots
                         ' after it keep width 0. The formatting below still runs with that array.
-                        fgHyphenation = False
                         Exit For
                     End If
                 Next
@@ -272,7 +268,7 @@ Partial Public Class ItemLabelPrintProcessor
         ' 包装種別/horei_sbt
         printrow("horei_sbt") = row("horei_sbt")
         ' 包装種別名称
-        printrow("horei_sbt_nm") = GetLocalSettingData("25", row("horei_sbt").ToString)
+        printrow("horei_sbt_nm") = GetLocalSettingData(Constants.SIGSTG_KEY_HOREI, row("horei_sbt").ToString)
 
         printrow("reizou_sign") = False           ' 冷蔵チェック/reizou_sign
         printrow("reitou_sign") = False         ' 冷凍チェック/reitou_sign
@@ -305,10 +301,10 @@ Partial Public Class ItemLabelPrintProcessor
         ' 依頼主電話番号 : 顧客　マスター．電話等の番号/kokyaku_tel
         ' 数字を一枠ずつ                                                         
         keyString = row("kokyaku_tel").ToString.Replace("-", "").Replace("(", "").Replace(")", "").trim
-        ' flg holds the character count after hyphens and parentheses are removed, so
+        ' kokyakuTelLength holds the character count after hyphens and parentheses are removed, so
         ' "03-1234-5678" leaves "0312345678", 10 characters. DBNull gives an empty string.
-        flg = keyString.Length
-        If flg > 0 Then
+        kokyakuTelLength = keyString.Length
+        If kokyakuTelLength > 0 Then
             For i As Integer = 0 To keyString.Length - 1
                 ' kokyaku_tel is copied only when at least one character remains after stripping.
                 printrow("kokyaku_tel") = row("kokyaku_tel")
@@ -320,21 +316,21 @@ Partial Public Class ItemLabelPrintProcessor
         End If
 
         '●依頼主(金融機関お届け時)
-        Dim kinyuKikanSbtList As DataRow = CodeMaster.FindByPrimaryKey("金融機関種別", row("kinyukikan_sbt").ToString)
+        Dim kinyuKikanSbtRow As DataRow = CodeMaster.FindByPrimaryKey("金融機関種別", row("kinyukikan_sbt").ToString)
         ' FindByPrimaryKey can return Nothing, and then the matching name field below is left
         ' unset. A hit prints code and name joined by a dot, so code_no "1" with name N gives
         ' "1.N".
-        Dim kozaSbtList As DataRow = CodeMaster.FindByPrimaryKey("口座種別", row("bank_account_sbt").ToString)
+        Dim kozaSbtRow As DataRow = CodeMaster.FindByPrimaryKey("口座種別", row("bank_account_sbt").ToString)
 
-        If kinyuKikanSbtList IsNot Nothing Then
-            Dim kinyuKikanSbtCodeNo As String = kinyuKikanSbtList.Item("code_no").ToString
-            Dim kinyuKikanSbtName As String = kinyuKikanSbtList.Item("code_nm").ToString
+        If kinyuKikanSbtRow IsNot Nothing Then
+            Dim kinyuKikanSbtCodeNo As String = kinyuKikanSbtRow.Item("code_no").ToString
+            Dim kinyuKikanSbtName As String = kinyuKikanSbtRow.Item("code_nm").ToString
             printrow("kinyukikan_sbt_nm") = kinyuKikanSbtCodeNo & "." & kinyuKikanSbtName
         End If
 
-        If kozaSbtList IsNot Nothing Then
-            Dim kozaSbtCodeNo As String = kozaSbtList.Item("code_no").ToString
-            Dim kozaSbtName As String = kozaSbtList.Item("code_nm").ToString
+        If kozaSbtRow IsNot Nothing Then
+            Dim kozaSbtCodeNo As String = kozaSbtRow.Item("code_no").ToString
+            Dim kozaSbtName As String = kozaSbtRow.Item("code_nm").ToString
             printrow("bank_account_sbt_nm") = kozaSbtCodeNo & "." & kozaSbtName
         End If
 
@@ -571,30 +567,30 @@ Partial Public Class ItemLabelPrintProcessor
         ' 荷物区分/waremono_kbn/任意
         ' 0:普通郵便物、1:現金類、2:貴金属類、3:有価証券類
         printrow("waremono_kbn") = row("waremono_kbn")
-        printrow("waremono_kbn_nm") = GetLocalSettingData("26", row("waremono_kbn").ToString)
+        printrow("waremono_kbn_nm") = GetLocalSettingData(Constants.SIGSTG_KEY_WAREMONO, row("waremono_kbn").ToString)
         printrow("waremono_sign") = False '○
 
         ' 生物区分 : 生物承諾をしている場合に値をセット。生物区分名称
         printrow("namamono_kbn") = row("namamono_kbn")
-        printrow("namamono_kbn_nm") = GetLocalSettingData("27", row("namamono_kbn").ToString)
+        printrow("namamono_kbn_nm") = GetLocalSettingData(Constants.SIGSTG_KEY_NAMAMONO, row("namamono_kbn").ToString)
         printrow("namamono_sign") = False '○
 
         ' 便類区分 : 便類区分名称/commodity_kbn_nm/任意
         ' コード名称
         printrow("binrui_kbn") = row("binrui_kbn")
-        printrow("binrui_kbn_nm") = GetLocalSettingData("28", row("binrui_kbn").ToString)
+        printrow("binrui_kbn_nm") = GetLocalSettingData(Constants.SIGSTG_KEY_BINRUI, row("binrui_kbn").ToString)
         printrow("binrui_sign") = False
 
         ' 逆さま厳守区分 : 逆さま厳守区分名称/gyakusama_ng_name/任意
         ' コード名称
         printrow("sakasama_ng_kbn") = row("sakasama_ng_kbn")
-        printrow("sakasama_ng_kbn_nm") = GetLocalSettingData("29", row("sakasama_ng_kbn").ToString)
+        printrow("sakasama_ng_kbn_nm") = GetLocalSettingData(Constants.SIGSTG_KEY_SAKASAMA_NG, row("sakasama_ng_kbn").ToString)
         printrow("sakasama_ng_sign") = False
 
         ' 下積み厳守区分 : 下積み厳守区分名称/shitadumi_ng_kbn_nm/任意
         ' コード名称
         printrow("shitadumi_ng_kbn") = row("shitadumi_ng_kbn")
-        printrow("shitadumi_ng_kbn_nm") = GetLocalSettingData("30", row("shitadumi_ng_kbn").ToString)
+        printrow("shitadumi_ng_kbn_nm") = GetLocalSettingData(Constants.SIGSTG_KEY_SHITADUMI_NG, row("shitadumi_ng_kbn").ToString)
         printrow("shitadumi_ng_sign") = False
 
         ' 代引セキュリティー保険額/daibiki_sec_amt/任意
@@ -606,17 +602,17 @@ Partial Public Class ItemLabelPrintProcessor
         'yupack_douitsu_wari_kbn と yupack_fukusuwari_kbn を考慮する
         Dim yupack_douitsu_wari_kbn As String = row("yupack_douitsu_wari_kbn").ToString
         Dim yupack_fukusuwari_kbn As String = row("yupack_fukusuwari_kbn").ToString
-        Dim strPoint As New List(Of String)
-        If yupack_douitsu_wari_kbn.Equals("1") Then
-            strPoint.Add("同一")
+        Dim discountNames As New List(Of String)
+        If yupack_douitsu_wari_kbn.Equals(Constants.YUPACK_DOUITSU_WARI_KBN_ARI) Then
+            discountNames.Add("同一")
         End If
-        If yupack_fukusuwari_kbn.Equals("1") Then
-            strPoint.Add("複数")
+        If yupack_fukusuwari_kbn.Equals(Constants.YUPACK_FUKUSUWARI_KBN_ARI) Then
+            discountNames.Add("複数")
         End If
         printrow("discount_kbn") = row("discount_kbn")
         ' Both flags "1" give "同一 複数", and neither gives an empty string, not DBNull. Only an
         ' untrimmed "1" counts.
-        printrow("discount_kbn_nm") = String.Join(" ", strPoint.ToArray())
+        printrow("discount_kbn_nm") = String.Join(" ", discountNames.ToArray())
 
         printrow("horei_amt") = row("horei_amt")         ' 包装額（抽出結果のまま）/horei_amt/任意
         printrow("waribiki_amt") = row("waribiki_amt")         ' 割引額（抽出結果のまま）/waribiki_amt/任意
@@ -818,9 +814,9 @@ Partial Public Class ItemLabelPrintProcessor
         End If
 
         '出荷待機区分：LeisureWaitingKbn，遊びの待機の場合「1」，暮らしの待機の場合「2」
-        Dim LBL_LEISURE_WAITING_KBN As String = ReplaceNullValueAsString(row("leisure_kbn"), String.Empty)
+        Dim leisureKbn As String = ReplaceNullValueAsString(row("leisure_kbn"), String.Empty)
         '滞留区分：LeisureStayKbn，KukoAriは「1」なし「0」
-        Dim LBL_LEISURE_STAY_KBN As String = ReplaceNullValueAsString(row("kukoriyo_kbn"), String.Empty)
+        Dim kukoriyoKbn As String = ReplaceNullValueAsString(row("kukoriyo_kbn"), String.Empty)
 
         ' プレイ年月日
         Dim play_ymd As DateTime = DateTime.Now
@@ -838,15 +834,15 @@ Partial Public Class ItemLabelPrintProcessor
         ' neither, nothing prints even though the date parsed.
         If TryParseDateTime(row("play_ymd"), play_ymd) Then
             'LeisureWaitingKbn(出荷待機区分)が1または2の場合
-            If (LBL_LEISURE_WAITING_KBN.Equals("1") = True OrElse _
-                LBL_LEISURE_WAITING_KBN.Equals("2") = True) Then
+            If (leisureKbn.Equals("1") = True OrElse _
+                leisureKbn.Equals("2") = True) Then
                 printrow("play_ymd") = play_ymd.ToString("yyyy/MM/dd")
                 printrow("play_ymd_year") = play_ymd.Year.ToString
                 printrow("play_ymd_month") = play_ymd.Month.ToString
                 printrow("play_ymd_day") = play_ymd.Day.ToString
             End If
             'LeisureStayKbnが1(KukoAri)の場合
-            If LBL_LEISURE_STAY_KBN.Equals("1") Then
+            If kukoriyoKbn.Equals("1") Then
                 printrow("boarding_ymd") = play_ymd.ToString("yyyy/MM/dd")
                 printrow("boarding_ymd_year") = play_ymd.Year.ToString
                 printrow("boarding_ymd_month") = play_ymd.Month.ToString
@@ -863,14 +859,14 @@ Partial Public Class ItemLabelPrintProcessor
             ' play_hh itself is copied whatever the leisure codes hold.
             printrow("play_hh") = play_hh
             'LeisureWaitingKbn(出荷待機区分)が1または2の場合
-            If (LBL_LEISURE_WAITING_KBN.Equals("1") = True OrElse _
-                LBL_LEISURE_WAITING_KBN.Equals("2") = True) Then
+            If (leisureKbn.Equals("1") = True OrElse _
+                leisureKbn.Equals("2") = True) Then
                 ' Mod 12 maps 13 to 1, and 12 or 0 to 0. NumberStyles.Any also accepts a sign, and
                 ' Mod keeps it, so -1 stays -1.
                 printrow("play_hh_12") = (play_hh Mod 12)
             End If
             'LeisureStayKbnが1(KukoAri)の場合
-            If LBL_LEISURE_STAY_KBN.Equals("1") Then
+            If kukoriyoKbn.Equals("1") Then
                 printrow("boarding_hh_12") = (play_hh Mod 12)
             End If
         End If
@@ -931,13 +927,13 @@ Partial Public Class ItemLabelPrintProcessor
         ' with kakitome_security_sbt "0", can keep it True, and only if the ledger master gives a
         ' print_cnt of 12 or less. A missing master row keeps it True.
         If PrintCustomerBarcode = True Then
-            Dim strLblSbt As String = ReplaceNullValueAsString(row("yubin_sbt"), String.Empty)
+            Dim yubinSbt As String = ReplaceNullValueAsString(row("yubin_sbt"), String.Empty)
             Dim kakitomeSecuritySbt As String = ReplaceNullValueAsString(row("kakitome_security_sbt"), String.Empty)
             'comprint_noの定義
             Dim comprintNo As String = ReplaceNullValueAsString(row("comprint_no"), String.Empty)
 
             'yubin_sbt=6の判定---Start
-            If strLblSbt = "6" Then
+            If yubinSbt = "6" Then
                 'T070DefLdgShtマスタからcomprint_noを基にprint_cntを取得する。
                 Dim defldgshtMstData As DataTable = DefaultLedgerSheetMaster.FindByPrimaryKey(comprintNo)
 
@@ -949,7 +945,7 @@ Partial Public Class ItemLabelPrintProcessor
                     End If
                 End If
                 'yubin_sbt=6の判定---End
-            ElseIf strLblSbt = "2" And _
+            ElseIf yubinSbt = "2" And _
                    kakitomeSecuritySbt = "0" Then
 
                 'T070DefLdgShtマスタからcomprint_noを基にprint_cntを取得する。
@@ -1070,22 +1066,22 @@ Partial Public Class ItemLabelPrintProcessor
             ' a normal case.
             cvsDataRows = cvsData.Select  'データが0件でもエラーではない
 
-            Dim Tracking_no As String = String.Empty
+            Dim tenpoTrackingNo As String = String.Empty
             Dim cvsDataRow As DataRow = Nothing
             'データがあった場合
             If cvsDataRows.Length > 0 Then
                 cvsDataRow = cvsDataRows(0)
 
                 '店舗追跡バーコードの生成
-                Tracking_no = cvsDataRow("cvs_cvs_cd").ToString.Substring(2, 2)
+                tenpoTrackingNo = cvsDataRow("cvs_cvs_cd").ToString.Substring(2, 2)
                 ' The store barcode joins characters 3 and 4 of cvs_cvs_cd, then the store code,
                 ' then tracking_no. cvs_cvs_cd needs at least four characters or Substring(2, 2)
                 ' throws. The widths 2, 6 and 12 below fit a six-character store code and a
                 ' twelve-character tracking number.
-                Tracking_no &= cvsDataRow("cvs_tenpo_cd").ToString
-                Tracking_no &= row("tracking_no").ToString
-                printrow("tenpo_tracking_barcode") = Tracking_no
-                printrow("tenpo_tracking_fmt") = FormatValue(Tracking_no, "-", New Integer() {2, 6, 12}) '2,6,12
+                tenpoTrackingNo &= cvsDataRow("cvs_tenpo_cd").ToString
+                tenpoTrackingNo &= row("tracking_no").ToString
+                printrow("tenpo_tracking_barcode") = tenpoTrackingNo
+                printrow("tenpo_tracking_fmt") = FormatValue(tenpoTrackingNo, "-", New Integer() {2, 6, 12}) '2,6,12
             End If
 
             'データが"0"(または空欄)の場合、空欄にする(表示なし)

@@ -227,7 +227,7 @@ Partial Public Class ItemLabelPrintProcessor
         Dim yumail_spsiyo_kbn As String '郵便マーク設置使用区分
         Dim print_no As String
         Dim ret As Boolean = False
-        Dim flg As Boolean
+        Dim isListedPrintNo As Boolean
         Dim dr() As DataRow
         '転換手数料料金に検索する条件の設定
         yubin_sbt = SqlUtility.GetValue(Of String)(transrow, "yubin_sbt")
@@ -290,14 +290,13 @@ Partial Public Class ItemLabelPrintProcessor
         If (yumail_spsiyo_kbn = "") Then
             yumail_spsiyo_kbn = "0"
         End If
-        flg = False
-        Dim RowPrintNo = _dtPrintNo
-        If RowPrintNo.Rows.Count > 0 Then
+        isListedPrintNo = False
+        If _dtPrintNo.Rows.Count > 0 Then
             ' Only the part of print_no before the first '#' is compared with CONSTANT01 of code
             ' list 68. A match restricts the lookup to master rows with label_print_shohin_cd
             ' 00201; no match excludes those rows.
-            If (RowPrintNo.Select("CONSTANT01 = '" & print_no.Trim.Split("#"c)(0) & "'").Length > 0) Then
-                flg = True
+            If (_dtPrintNo.Select("CONSTANT01 = '" & print_no.Trim.Split("#"c)(0) & "'").Length > 0) Then
+                isListedPrintNo = True
             End If
         End If
 
@@ -321,7 +320,7 @@ Partial Public Class ItemLabelPrintProcessor
             sqlstring = sqlstring & " and jigyoshoshishobako_kbn       = '" & If(Utility.Core.ReplaceNullValueAsString(jigyoshoshishobako_kbn, "0").Trim = "", "0", Utility.Core.ReplaceNullValueAsString(jigyoshoshishobako_kbn, "0").Trim) & "'"
             sqlstring = sqlstring & " and daibiki_matome_kbn           = '" & daibiki_matome_kbn & "'"
             sqlstring = sqlstring & " and yumail_spsiyo_kbn            = '" & If(Utility.Core.ReplaceNullValueAsString(yumail_spsiyo_kbn, "0").Trim = "", "0", Utility.Core.ReplaceNullValueAsString(yumail_spsiyo_kbn, "0").Trim) & "'"
-            If flg = True Then
+            If isListedPrintNo = True Then
                 sqlstring += " and label_print_shohin_cd = '00201'"
             Else
                 sqlstring += " and label_print_shohin_cd <> '00201'"
@@ -650,17 +649,17 @@ Partial Public Class ItemLabelPrintProcessor
         ' One request row is built per number. The key goes into TsuisekiNo, and the attributes
         ' come from that number's parcel row.
         For Each key As String In tsuisekiNoSet.Keys
-            Dim transrow As DataRow = tsuisekiNoOverlapCheckReqTable.NewRow()
-            Dim tmpData2 As DataRow = tsuisekiNoSet(key)
-            transrow("UserID") = Configuration.SystemContext.LoginUserID
-            transrow("TsuisekiNo") = key
-            transrow("yubin_sbt") = tmpData2("yubin_sbt")    '郵便種別
-            transrow("horei_sbt") = tmpData2("horei_sbt")       '法令種別
-            transrow("motochaku_sbt") = tmpData2("motochaku_sbt")       '元着種別
-            transrow("daibiki_sbt") = tmpData2("daibiki_sbt")       '代引種別
-            transrow("kakitome_security_sbt") = tmpData2("kakitome_security_sbt")       '書留・セキュリティ種別
-            transrow("print_no") = tmpData2("print_no")      '2012/9/6ADD
-            tsuisekiNoOverlapCheckReqTable.Rows.Add(transrow)
+            Dim requestRow As DataRow = tsuisekiNoOverlapCheckReqTable.NewRow()
+            Dim parcelRow As DataRow = tsuisekiNoSet(key)
+            requestRow("UserID") = Configuration.SystemContext.LoginUserID
+            requestRow("TsuisekiNo") = key
+            requestRow("yubin_sbt") = parcelRow("yubin_sbt")    '郵便種別
+            requestRow("horei_sbt") = parcelRow("horei_sbt")       '法令種別
+            requestRow("motochaku_sbt") = parcelRow("motochaku_sbt")       '元着種別
+            requestRow("daibiki_sbt") = parcelRow("daibiki_sbt")       '代引種別
+            requestRow("kakitome_security_sbt") = parcelRow("kakitome_security_sbt")       '書留・セキュリティ種別
+            requestRow("print_no") = parcelRow("print_no")      '2012/9/6ADD
+            tsuisekiNoOverlapCheckReqTable.Rows.Add(requestRow)
         Next
         tsuisekiNoOverlapCheckReqTable.AcceptChanges()
 
@@ -697,32 +696,32 @@ Partial Public Class ItemLabelPrintProcessor
                             ' A returned number that is not a key of tsuisekiNoSet raises
                             ' KeyNotFoundException. The ApplicationException handler below does
                             ' not catch it.
-                            Dim tmpData As DataRow = tsuisekiNoSet(readTsuisekiNo)
+                            Dim parcelRow As DataRow = tsuisekiNoSet(readTsuisekiNo)
 
                             Dim shikibetsucd As String = ""
                             Dim shohinCD As String = ""
-                            If convertKamotsuInfo2TsuisekiNoKey(tmpData, shikibetsucd, shohinCD) Then
+                            If convertKamotsuInfo2TsuisekiNoKey(parcelRow, shikibetsucd, shohinCD) Then
                                 ' The same override order and code 84 mapping as in getTsuisekiNo
                                 ' are applied to the product code from the conversion master.
-                                Dim newShikibetsuCD As String = shohinCD
+                                Dim newShohinCD As String = shohinCD
                                 If Conveni Then
-                                    newShikibetsuCD = "301"
+                                    newShohinCD = "301"
                                 End If
                                 If KyokumadoAri Then
-                                    newShikibetsuCD = "302"
+                                    newShohinCD = "302"
                                 End If
                                 If KyokumadoNasi Then
-                                    newShikibetsuCD = "303"
+                                    newShohinCD = "303"
                                 End If
 
                                 If LabelPrintService.m_usrLinMst_login IsNot Nothing AndAlso Utility.Core.ReplaceNullValueAsString(LabelPrintService.m_usrLinMst_login.Item("LINE_information_kbn"), "").Trim() = "0" Then
-                                    Dim codeMst As System.Data.DataRow = Entity.SettingMaster.FindByPrimaryKey("84", newShikibetsuCD)
+                                    Dim codeMst As System.Data.DataRow = Entity.SettingMaster.FindByPrimaryKey("84", newShohinCD)
                                     If codeMst IsNot Nothing Then
-                                        newShikibetsuCD = Utility.Core.ReplaceNullValueAsString(codeMst("CONSTANT01"), "").Trim()
+                                        newShohinCD = Utility.Core.ReplaceNullValueAsString(codeMst("CONSTANT01"), "").Trim()
                                     End If
                                 End If
                                 '枠が使えない場合、追跡NO格納用テーブルから追跡NOを削除する
-                                EntT070TsuisekiNo.DeleteTsuisekiNoWaku(accessor, shikibetsucd, newShikibetsuCD, TsuisekiNo)
+                                EntT070TsuisekiNo.DeleteTsuisekiNoWaku(accessor, shikibetsucd, newShohinCD, TsuisekiNo)
                             End If
                         Catch ex As ApplicationException
                             WriteErrLog.WriteErrLog(ex, False)

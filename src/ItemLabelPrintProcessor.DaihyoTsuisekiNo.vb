@@ -189,53 +189,49 @@ Partial Public Class ItemLabelPrintProcessor
             ElseIf kind.Trim.Equals("103") Then
                 Dim i As Integer
                 Dim j As Integer
-                Dim cnt As Integer
-                Dim tmp As Long
-                Dim total As Integer
-                Dim laf As Integer
+                Dim weightedSum As Long
+                Dim remainder As Integer
+                Dim checkDigit As Integer
 
-                cnt = 0
                 ' Each character of okuriNo.ToString is parsed as a digit, so okuriNo must be a
                 ' non-negative whole number with no decimal places.
                 j = okuriNo.ToString.Length - 1
-                tmp = 0
+                weightedSum = 0
                 For i = 0 To okuriNo.ToString.Length - 1
                     ' Every digit is weighted 3. The check digit is (10 - sum mod 10) mod 10.
                     ' Example: 12 gives 2*3 + 1*3 = 9, check digit 1, result 121.
-                    tmp = tmp + CInt(okuriNo.ToString.Substring(j, 1)) * 3
+                    weightedSum = weightedSum + CInt(okuriNo.ToString.Substring(j, 1)) * 3
                     j = j - 1
                 Next
-                total = tmp Mod 10
-                If total <> 0 Then
-                    laf = 10 - total
+                remainder = weightedSum Mod 10
+                If remainder <> 0 Then
+                    checkDigit = 10 - remainder
                 Else
-                    laf = 0
+                    checkDigit = 0
                 End If
-                result = okuriNo * 10 + laf
+                result = okuriNo * 10 + checkDigit
             ElseIf kind.Trim.Equals("1031") Then
                 Dim i As Integer
                 Dim j As Integer
-                Dim cnt As Integer
-                Dim tmp As Long
-                Dim total As Integer
-                Dim laf As Integer
+                Dim weightedSum As Long
+                Dim remainder As Integer
+                Dim checkDigit As Integer
                 Dim fugou As Boolean
 
                 '''---------------------------------------------------------------
                 ' パラメータ設定
                 '''---------------------------------------------------------------
-                cnt = 0
                 j = okuriNo.ToString.Length - 1
-                tmp = 0
+                weightedSum = 0
                 fugou = True
                 For i = 0 To okuriNo.ToString.Length - 1
                     ' Weights alternate 3, 1, 3... starting from the rightmost digit. Example: 12
                     ' gives 2*3 + 1 = 7, check digit 3, result 123.
                     If fugou Then
-                        tmp = tmp + CInt(okuriNo.ToString.Substring(j, 1)) * 3
+                        weightedSum = weightedSum + CInt(okuriNo.ToString.Substring(j, 1)) * 3
                         fugou = False
                     Else
-                        tmp = tmp + CInt(okuriNo.ToString.Substring(j, 1))
+                        weightedSum = weightedSum + CInt(okuriNo.ToString.Substring(j, 1))
                         fugou = True
                     End If
                     j = j - 1
@@ -243,13 +239,13 @@ Partial Public Class ItemLabelPrintProcessor
                 '''---------------------------------------------------------------
                 ' チャックデジット算出
                 '''---------------------------------------------------------------
-                total = tmp Mod 10
-                If total <> 0 Then
-                    laf = 10 - total
+                remainder = weightedSum Mod 10
+                If remainder <> 0 Then
+                    checkDigit = 10 - remainder
                 Else
-                    laf = 0
+                    checkDigit = 0
                 End If
-                result = okuriNo * 10 + laf
+                result = okuriNo * 10 + checkDigit
             ElseIf kind.Trim.Equals("0") Then
                 result = okuriNo
             Else
@@ -293,13 +289,13 @@ Partial Public Class ItemLabelPrintProcessor
 
     Friend Shared Function GetJuryoshoKey(ByVal curPrtRow As DataRow) As String
         Dim result As String = String.Empty
-        Dim sepalater As String = String.Empty
+        Dim separator As String = String.Empty
 
         ' Uses the same columns in the same order as IsPrintBreak, so rows that do not break share
         ' one key. Example: values A and B give "A|B".
         For Each columnName As String In _BreakCheckColumnArray
-            result = result & sepalater & curPrtRow.Item(columnName).ToString.Trim
-            sepalater = "|"
+            result = result & separator & curPrtRow.Item(columnName).ToString.Trim
+            separator = "|"
         Next
 
         Return result
@@ -358,16 +354,14 @@ Partial Public Class ItemLabelPrintProcessor
     ''' </summary>
     ''' <returns>作成した2次元バーコード用データ</returns>
     Friend Shared Function CreateCustomerBarcodeValue(ByVal values As Dictionary(Of String, String)) As String
-        Dim customerBarcodeValue As String = String.Empty
-
-        Return customerBarcodeValue
+        Return String.Empty
     End Function
 
     ''' <summary>
     ''' Row で示される現レコード印字対象データの追跡番号の支払要否区分を返す
     ''' </summary>
     ''' <param name="row">印字対象データ（レコード）</param>
-    Friend Shared Function IsPayOutTsuisekiNo(ByVal row As DataRow) As TsuisekiNoPaymentType
+    Friend Shared Function GetTsuisekiNoPaymentType(ByVal row As DataRow) As TsuisekiNoPaymentType
         Dim result As TsuisekiNoPaymentType = TsuisekiNoPaymentType.None
         Dim yubinSbt As String = Core.ReplaceNullValueAsString(row("yubin_sbt"), String.Empty)
         Dim daibikiSbt As String = Core.ReplaceNullValueAsString(row("daibiki_sbt"), String.Empty)

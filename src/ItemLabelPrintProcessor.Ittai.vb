@@ -39,10 +39,10 @@ Partial Public Class ItemLabelPrintProcessor
         Dim item_cnt As Integer = 1
 
 
-        Dim PoseNum As Decimal = 0
+        Dim kanriNoSuffix As Decimal = 0
         Dim kanri_no As String
-        Dim wk_kanri_no As Decimal
-        Dim Get_bunshi_No As String
+        Dim prevKanriNoSuffix As Decimal
+        Dim kanriNoSuffixText As String
         Dim i As Integer
 
         Dim TaxRatekbnTbl As Hashtable
@@ -65,31 +65,29 @@ Partial Public Class ItemLabelPrintProcessor
 
 
             For i = 0 To dt.Rows.Count - 1
-                Dim drCSVOutput As DataRow = dt.Rows(i)
-                kanri_no = drCSVOutput("kanri_no").ToString.Trim '管理№
+                Dim printRow As DataRow = dt.Rows(i)
+                kanri_no = printRow("kanri_no").ToString.Trim '管理№
                 ' Single quotes are doubled because kanri_no is placed inside a literal in the
                 ' filter.
-                Dim strKanreiWhere As String = "and kanri_no = '" & kanri_no.Replace("'", "''") & "'"
-
-                Get_bunshi_No = String.Empty
+                Dim strKanriWhere As String = "and kanri_no = '" & kanri_no.Replace("'", "''") & "'"
 
                 ' Mid is 1-based, so this takes the text from the 9th character on.
                 ' Convert.ToDecimal throws if that text is not numeric.
-                Get_bunshi_No = Mid(Utility.Core.ReplaceNullValueAsString(drCSVOutput("kanri_no"), String.Empty).Trim, 9)
-                PoseNum = Convert.ToDecimal(Get_bunshi_No)
+                kanriNoSuffixText = Mid(Utility.Core.ReplaceNullValueAsString(printRow("kanri_no"), String.Empty).Trim, 9)
+                kanriNoSuffix = Convert.ToDecimal(kanriNoSuffixText)
 
                 ' The counters restart only when the part of kanri_no from the 9th character
                 ' on changes, so consecutive rows with the same suffix share the paging state.
-                ' wk_kanri_no is set only for rows that are kept, not for rows marked for
+                ' prevKanriNoSuffix is set only for rows that are kept, not for rows marked for
                 ' deletion.
-                If Decimal.Compare(PoseNum, wk_kanri_no) <> 0 Then
+                If Decimal.Compare(kanriNoSuffix, prevKanriNoSuffix) <> 0 Then
                     item_record_max = 20 ' 一体伝票の制御件数10件を超えた場合に作成
                     item_max = 0
                     item_cnt = 1
                 End If
 
                 '一体伝票対象のデータを取得する
-                itt_dt = EntT070WrkTblPriIvc.SelectIttaiPrintData(strKanreiWhere)
+                itt_dt = EntT070WrkTblPriIvc.SelectIttaiPrintData(strKanriWhere)
 
                 ' This column is filled from the estimate detail rows below. When several rows
                 ' have a remark, the last non-empty one wins.
@@ -253,8 +251,7 @@ Partial Public Class ItemLabelPrintProcessor
                 print_srt_dt = print_dt.Clone()
                 ' The merged lines print in seq_no order, meaning the order of each group's
                 ' earliest line.
-                Dim ArrSort() As System.Data.DataRow = CType(print_dt.Select(Nothing, "seq_no ASC").Clone, System.Data.DataRow())
-                For Each itt_row As DataRow In ArrSort
+                For Each itt_row As DataRow In print_dt.Select(Nothing, "seq_no ASC")
                     print_srt_dt.ImportRow(itt_row)
                 Next
 
@@ -415,7 +412,7 @@ Partial Public Class ItemLabelPrintProcessor
                     End If
 
                     dt.Rows(i).Item("ittai_seikyushohizei_amt") = Zeirituhasu8Calc + Zeirituhasu10Calc
-                    wk_kanri_no = PoseNum
+                    prevKanriNoSuffix = kanriNoSuffix
                     ' Set "0" explicitly so that only rows marked above are removed.
                     dt.Rows(i).Item("ittai_okurijoprint_delflg") = "0"
                 End If

@@ -60,7 +60,7 @@ Partial Public Class ItemLabelPrintProcessor
                     intOutAmt = Utility.Core.ReplaceNullValueAsLong(strcRetDT.Rows(intIdx).Item("ittai_seikyugoukei_amt"), 0)
                     intOutShouhizei = Utility.Core.ReplaceNullValueAsLong(strcRetDT.Rows(intIdx).Item("ittai_seikyushohizei_amt"), 0)
 
-                    ' The slip is printed only when the invoice is printed. Both branches
+                    ' The slip is printed only when the shipping label (ittai_okurijoprint_flg) is printed. Both branches
                     ' write the same three ittai amounts.
                     If strcRetDT.Rows(intIdx).Item("ittai_okurijoprint_flg") = "1" Then
 
@@ -74,7 +74,7 @@ Partial Public Class ItemLabelPrintProcessor
                                                 drTarget _
                                                , "mt_seikyugoukei_amt" _
                                                , strcRetDT.Rows(intIdx).Item("mt_seikyugoukei_amt").ToString() _
-                                               , CStr(7) _
+                                               , "7" _
                                                , String.Empty
                                             )
                         strcRetDT.Rows(intIdx).Item("mt_seikyusyohizei_amt") = intOutShouhizei
@@ -312,82 +312,70 @@ Partial Public Class ItemLabelPrintProcessor
     ''' <remarks></remarks>
     Public Function SetlblSeikyuAmn(ByVal trnNimotsu_amn As Integer, ByVal Shizai_amn As Integer, ByVal seikyu_tax_kbn As String, ByVal seikyu_tax_calc_kbn As String) As Integer
 
-        Dim tx As DataTable = Entity.T021ExciseRate.GetTaxRate
+        Dim taxRateTable As DataTable = Entity.T021ExciseRate.GetTaxRate
         Dim result As Integer = 0
 
         ' With no tax rate row the result stays 0, whatever the amounts are.
-        If tx.Rows.Count > 0 Then
+        If taxRateTable.Rows.Count > 0 Then
 
-            Dim tx1 As DataRow = Nothing
-            Dim tx2 As DataTable
-            Dim TaxRateMst As New EntT070SigStgMst
+            Dim podStgTable As DataTable
 
-            Dim GetTax As Decimal
-            Dim caltax As Decimal
-            Dim ToalKikin As Decimal
+            Dim taxAmn As Decimal
+            Dim taxRatePercent As Decimal
+            Dim totalAmn As Decimal
 
             'このメソッドはMBのユーティルコントロールに記載が無く、独自個別対応のFNCロジックです。
 
             '消費税増税対応
             'ユーティルに移植した方のコードに合わせるためDBHelper.GetDecimalを使用します。
-            caltax = DBHelper.GetDecimal(tx.Rows(0)("CspTaxRat")) * 100
+            taxRatePercent = DBHelper.GetDecimal(taxRateTable.Rows(0)("CspTaxRat")) * 100
 
-            ' GetTax starts as Shizai_amn. That value is returned unchanged when the calc kbn
+            ' taxAmn starts as Shizai_amn. That value is returned unchanged when the calc kbn
             ' is not "0" to "3", or when it is "3" with tax kbn "1".
-            ToalKikin = DBHelper.GetInt(trnNimotsu_amn)
-            GetTax = DBHelper.GetDecimal(Shizai_amn)
+            totalAmn = DBHelper.GetInt(trnNimotsu_amn)
+            taxAmn = DBHelper.GetDecimal(Shizai_amn)
 
-            tx2 = Entity.T070PodStg.GetPodStgList
+            podStgTable = Entity.T070PodStg.GetPodStgList
 
             ' Only whether a settings row exists is checked here. Without one the tax is 0 for
             ' every calc kbn.
-            If tx2.Rows.Count > 0 Then
-                tx1 = tx2.Rows(0)
-
+            If podStgTable.Rows.Count > 0 Then
                 '画面の「税込請求額」か「消費税額」の選択を判定
-                Dim seikyu_tax_kbn_select As String
-                Dim seikyu_tax_calc_kbn_select As String
-
-                seikyu_tax_kbn_select = String.Empty
-                seikyu_tax_calc_kbn_select = String.Empty
-
-                seikyu_tax_kbn_select = seikyu_tax_kbn
-                seikyu_tax_calc_kbn_select = seikyu_tax_calc_kbn
-                ' Rate 10 gives caltax 10. A tax-included 1000 then carries 1000*10/110 =
+                ' Rate 10 gives taxRatePercent 10. A tax-included 1000 then carries 1000*10/110 =
                 ' 90.909 tax: "0" gives 90, "1" gives 91, "2" gives 91. Int floors toward
                 ' negative infinity, so a negative total moves down, not toward zero.
-                If seikyu_tax_calc_kbn_select = "0" Then
+                If seikyu_tax_calc_kbn = "0" Then
                     '消費税計算特例：切り捨て
-                    GetTax = Int(ToalKikin * caltax / (100 + caltax))
+                    taxAmn = Int(totalAmn * taxRatePercent / (100 + taxRatePercent))
                 End If
-                If seikyu_tax_calc_kbn_select = "1" Then
+                If seikyu_tax_calc_kbn = "1" Then
                     '消費税計算特例：四捨五入
-                    GetTax = Int(ToalKikin * caltax / (100 + caltax) + 0.5D)
+                    taxAmn = Int(totalAmn * taxRatePercent / (100 + taxRatePercent) + 0.5D)
                 End If
-                If seikyu_tax_calc_kbn_select = "2" Then
+                If seikyu_tax_calc_kbn = "2" Then
                     '消費税計算特例：切り上げ
-                    GetTax = Int(ToalKikin * caltax / (100 + caltax) + 0.999D)
+                    taxAmn = Int(totalAmn * taxRatePercent / (100 + taxRatePercent) + 0.999D)
                 End If
                 ' Under rule "3", tax kbn "1" keeps the Shizai_amn value and any other tax kbn
                 ' forces the tax to 0.
-                If seikyu_tax_calc_kbn_select = "3" Then
+                If seikyu_tax_calc_kbn = "3" Then
                     '消費税計算特例：課税区分による
-                    If seikyu_tax_kbn_select = "1" Then
+                    If seikyu_tax_kbn = "1" Then
                         '簡易課税
                     Else
                         '一般課税
-                        GetTax = 0
+                        taxAmn = 0
                     End If
                 End If
             Else
-                GetTax = 0
+                taxAmn = 0
             End If
 
 
             ' The value returned is the tax share worked out above, not the billed total.
-            ' Decimal GetTax already holds a whole number here, so the conversion only changes
+            ' Decimal taxAmn already holds a whole number here, so the conversion only changes
             ' the type.
-            result = Convert.ToInt32(GetTax)
+            result = Convert.ToInt32(taxAmn)
 
         End If
 

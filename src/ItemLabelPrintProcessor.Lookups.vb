@@ -26,7 +26,7 @@ Partial Public Class ItemLabelPrintProcessor
     ''' </summary>
     Friend Function GetLocalSettingData(ByVal syscode As String, _
                                      ByVal code As String) As String
-        ' The one-argument overload always reads the constant01 column.
+        ' This overload always reads the constant01 column.
         Return GetLocalSettingData(syscode, code, "constant01")
     End Function
 
@@ -222,15 +222,15 @@ Partial Public Class ItemLabelPrintProcessor
     Public Function SetItemCnt(ByVal src As DataTable, ByRef dest As DataTable) As Boolean
 
         Dim result As Boolean = True
-        Dim um As DataTable = Nothing
+        Dim movedRows As DataTable = Nothing
         Try
             '''小物統括集計処理
-            Dim yusoKbnKanriNoList As New List(Of String)
-            Dim kanriNoList As New List(Of String)
+            Dim checkedSyuyakuKanriNoList As New List(Of String)
+            Dim checkedSyuyakuNoList As New List(Of String)
             Dim execData As DataTable = src.Copy
-            ' um has execData's columns but no rows. It collects the updated rows and becomes
+            ' movedRows has execData's columns but no rows. It collects the updated rows and becomes
             ' dest.
-            um = execData.Clone
+            movedRows = execData.Clone
             Dim taxRat As Decimal = Decimal.Zero
 
             '消費税率の設定
@@ -253,7 +253,6 @@ Partial Public Class ItemLabelPrintProcessor
                     .kanriNo = row("kanri_no").ToString.TrimEnd}
             'データがあるか
             If groupHakkoData.Count > 0 Then
-                Dim execSyuyakuPostData As New Dictionary(Of String, Object) ''戻り値:本数
                 Dim kosuData As DataTable
                 kosuData = Nothing
                 For Each postData In groupHakkoData.Distinct
@@ -273,10 +272,10 @@ Partial Public Class ItemLabelPrintProcessor
                         ' The order of precedence is syuyaku_kanri_no, then
                         ' yuso_kosu_syuyaku_no, then kanri_no. A group that was already
                         ' handled leaves sortData as Nothing, so nothing is written for it.
-                        If Not yusoKbnKanriNoList.Exists(Function(kanriNo) kanriNo = syuyakuKanriNo) Then
+                        If Not checkedSyuyakuKanriNoList.Exists(Function(kanriNo) kanriNo = syuyakuKanriNo) Then
                             '集約管理番号がリストにない場合、集約管理番号の件数を元に本数を取得
 
-                            If Not kanriNoList.Exists(Function(kanriNo) kanriNo = syuyakuNo) Then
+                            If Not checkedSyuyakuNoList.Exists(Function(kanriNo) kanriNo = syuyakuNo) Then
                                 'すでに集約番号がチェック済の場合は処理をすましている為、本数取得は行わない
                                 'スキップ
 
@@ -314,7 +313,7 @@ Partial Public Class ItemLabelPrintProcessor
                                                     Select row
                                     End If
                                     '取得した集約管理番号毎にリスト化する
-                                    yusoKbnKanriNoList.Add(syuyakuKanriNo)
+                                    checkedSyuyakuKanriNoList.Add(syuyakuKanriNo)
 
                                 ElseIf Not syuyakuNo = String.Empty Then
                                     '上記以外で輸送個数集約番号がある場合は輸送個数集約番号で処理
@@ -344,7 +343,7 @@ Partial Public Class ItemLabelPrintProcessor
                                                      Select row
                                     End If
                                     '取得した集約番号毎にリスト化する
-                                    kanriNoList.Add(syuyakuNo)
+                                    checkedSyuyakuNoList.Add(syuyakuNo)
 
                                 Else
                                     '集約がないものは、管理番号での本数取得
@@ -413,7 +412,7 @@ Partial Public Class ItemLabelPrintProcessor
                                 'chkSaveDataRowの管理番号にて再検索
                                 Dim chkKanriNo As Object = chkSaveDataRow("kanri_no")
                                 ' Every execData row with this kanri_no is updated and later
-                                ' moved to um, whatever its del_kbn or print date, because
+                                ' moved to movedRows, whatever its del_kbn or print date, because
                                 ' execData itself is not filtered.
                                 Dim groupHakkoData2 As EnumerableRowCollection(Of DataRow) =
                                     From row In execData _
@@ -433,19 +432,18 @@ Partial Public Class ItemLabelPrintProcessor
 
                             '現データにクローン、その後元データを削除
                             For Each row As DataRow In delData
-                                um.Rows.Add(row.ItemArray)
+                                movedRows.Rows.Add(row.ItemArray)
                                 ' Each row is deleted from execData once it is moved. A later
                                 ' group or a repeated kanri_no then finds nothing to copy, so
-                                ' no row is added to um twice.
+                                ' no row is added to movedRows twice.
                                 row.Delete()
                             Next
 
                             '再度データを精査
-                            um.AcceptChanges()
+                            movedRows.AcceptChanges()
                             execData.AcceptChanges()
 
                         End If
-                        execSyuyakuPostData.Clear()
                         ' The counts are already copied into execData, so kosuData can be
                         ' released before the next group.
                         If Not kosuData Is Nothing Then kosuData.Dispose()
@@ -459,14 +457,14 @@ Partial Public Class ItemLabelPrintProcessor
             ' The exception is rethrown, so False is never returned and dest keeps whatever
             ' the caller passed in.
             result = False
-            um.Dispose()
-            um = Nothing
+            movedRows.Dispose()
+            movedRows = Nothing
             WriteErrLog.WriteErrLog(ex)
             Throw ex
         End Try
-        ' dest holds only the rows that were moved into um, sorted by yuso_kosu_eda_no within
+        ' dest holds only the rows that were moved into movedRows, sorted by yuso_kosu_eda_no within
         ' each group.
-        dest = um
+        dest = movedRows
         Return result
     End Function
 

@@ -214,7 +214,7 @@ Partial Public Class ItemLabelPrintProcessor
         dr("douitsu_sign") = False
         ' The raw field value is compared, not its text, so only a string "1" sets the flag.
         ' douitsu_text is written only in that case.
-        If (dr("yupack_douitsu_wari_kbn").Equals("1")) Then
+        If (dr("yupack_douitsu_wari_kbn").Equals(Constants.YUPACK_DOUITSU_WARI_KBN_ARI)) Then
             dr("douitsu_sign") = True
             dr("douitsu_text") = "同一"
         End If
@@ -222,46 +222,46 @@ Partial Public Class ItemLabelPrintProcessor
         dr("syuka_sign") = False
         dr("mochikomi_sign") = False
         Select Case (dr("mochikomi_syuka_kbn").ToString())
-            Case "0"
+            Case Constants.SASHIDASHI_KBN_SHUKA
                 dr("syuka_sign") = True
-            Case "1"
+            Case Constants.SASHIDASHI_KBN_MOCHIKOMI
                 dr("mochikomi_sign") = True
         End Select
 
         dr("waremono_sign") = False
-        If (dr("waremono_kbn").ToString().Equals("1")) Then
+        If (dr("waremono_kbn").ToString().Equals(Constants.WAREMONO_KBN_ARI)) Then
             dr("waremono_sign") = True
         End If
         dr("namamono_sign") = False
-        If (dr("namamono_kbn").ToString().Equals("1")) Then
+        If (dr("namamono_kbn").ToString().Equals(Constants.NAMAMONO_KBN_ARI)) Then
             dr("namamono_sign") = True
         End If
         dr("binrui_sign") = False
-        If (dr("binrui_kbn").ToString().Equals("1")) Then
+        If (dr("binrui_kbn").ToString().Equals(Constants.BINRUI_KBN_ARI)) Then
             dr("binrui_sign") = True
         End If
         dr("sakasama_ng_sign") = False
-        If (dr("sakasama_ng_kbn").ToString().Equals("1")) Then
+        If (dr("sakasama_ng_kbn").ToString().Equals(Constants.SAKASAMA_NG_KBN_ARI)) Then
             dr("sakasama_ng_sign") = True
         End If
         dr("shitadumi_ng_sign") = False
-        If (dr("shitadumi_ng_kbn").ToString().Equals("1")) Then
+        If (dr("shitadumi_ng_kbn").ToString().Equals(Constants.SHITADUMI_NG_KBN_ARI)) Then
             dr("shitadumi_ng_sign") = True
         End If
 
         ' notice_sign is only ever set to True here. When neither notice flag is "1", it keeps
         ' whatever the row already held.
-        If (dr("todokehagaki_kbn").ToString().Equals("1") OrElse dr("todokemail_kbn").ToString().Equals("1")) Then
+        If (dr("todokehagaki_kbn").ToString().Equals(Constants.TODOKEHAGAKI_KBN_NECESSITY) OrElse dr("todokemail_kbn").ToString().Equals(Constants.TODOKEMAIL_KBN_NECESSITY)) Then
             dr("notice_sign") = True
         End If
 
         dr("reizou_sign") = False
         dr("reitou_sign") = False
         Select Case (dr("horei_sbt").ToString())
-            Case "0"   '冷凍冷蔵無し
-            Case "1"
+            Case Constants.HOREI_SBT_NONE   '冷凍冷蔵無し
+            Case Constants.HOREI_SBT_REIZOU
                 dr("reizou_sign") = True
-            Case "2"
+            Case Constants.HOREI_SBT_REITOU
                 dr("reitou_sign") = True
         End Select
 
@@ -277,27 +277,27 @@ Partial Public Class ItemLabelPrintProcessor
         dr("delivery_time_sign_am") = False
         dr("delivery_time_sign_none") = False
         Select Case (dr("delivery_appoint_time").ToString())
-            Case "00"
+            Case Constants.DELIVERY_TIME_NONE
                 dr("delivery_time_sign_none") = True
-            Case "51"
+            Case Constants.DELIVERY_TIME_AM
                 dr("delivery_time_sign_am") = True
-            Case "52"
+            Case Constants.DELIVERY_TIME_12_14
                 dr("delivery_time_sign_12_14") = True
-            Case "53"
+            Case Constants.DELIVERY_TIME_14_16
                 dr("delivery_time_sign_14_16") = True
-            Case "54"
+            Case Constants.DELIVERY_TIME_16_18
                 dr("delivery_time_sign_16_18") = True
-            Case "55"
+            Case Constants.DELIVERY_TIME_18_20
                 dr("delivery_time_sign_18_20") = True
-            Case "57"
+            Case Constants.DELIVERY_TIME_19_21
                 dr("delivery_time_sign_19_21") = True
-            Case "56"
+            Case Constants.DELIVERY_TIME_20_21
                 dr("delivery_time_sign_20_21") = True
-            Case "70"
+            Case Constants.DELIVERY_TIME_08_12
                 dr("delivery_time_sign_08_12") = True
-            Case "71"
+            Case Constants.DELIVERY_TIME_12_17
                 dr("delivery_time_sign_12_17") = True
-            Case "72"
+            Case Constants.DELIVERY_TIME_17_21
                 dr("delivery_time_sign_17_21") = True
         End Select
 
@@ -311,19 +311,19 @@ Partial Public Class ItemLabelPrintProcessor
         ' Size codes are matched as three-digit text, so "60" sets no size flag. The same
         ' holds for unknown delivery time codes above.
         Select Case (dr("size_kbn").ToString())
-            Case "060"
+            Case Constants.SIZE_KBN_60
                 dr("size_60_sign") = True
-            Case "080"
+            Case Constants.SIZE_KBN_80
                 dr("size_80_sign") = True
-            Case "100"
+            Case Constants.SIZE_KBN_100
                 dr("size_100_sign") = True
-            Case "120"
+            Case Constants.SIZE_KBN_120
                 dr("size_120_sign") = True
-            Case "140"
+            Case Constants.SIZE_KBN_140
                 dr("size_140_sign") = True
-            Case "160"
+            Case Constants.SIZE_KBN_160
                 dr("size_160_sign") = True
-            Case "170"
+            Case Constants.SIZE_KBN_170
                 dr("size_170_sign") = True
         End Select
 
@@ -390,33 +390,33 @@ Partial Public Class ItemLabelPrintProcessor
     ''' <remarks></remarks>
     Friend Sub setPrintShohinDataToPrintTable(ByVal configSet As DataSet, ByVal recdata As DataTable, ByRef printrow As DataRow)
 
-        Dim shohin_sum As Integer = 0
+        Dim shohin_slot_cnt As Integer = 0
         Try
             ' 0.印刷サンプル
             '0-05. 商品情報
-            Dim dtShohinMstHer As DataTable = configSet.Tables("T070SepDefLdgShtMstHer")
-            If dtShohinMstHer.Rows.Count > 0 Then
+            Dim dtHeader As DataTable = configSet.Tables("T070SepDefLdgShtMstHer")
+            If dtHeader.Rows.Count > 0 Then
                 ' If there is no header row or item_cnt is not numeric, one slot is assumed. A
                 ' value of 0 or less prints no items at all.
-                If (TryParse(Of Integer)(dtShohinMstHer.Rows(0)("item_cnt").ToString(), shohin_sum) = False) Then
-                    shohin_sum = 1
+                If (TryParse(Of Integer)(dtHeader.Rows(0)("item_cnt").ToString(), shohin_slot_cnt) = False) Then
+                    shohin_slot_cnt = 1
                 End If
             Else
-                shohin_sum = 1
+                shohin_slot_cnt = 1
             End If
 
             Dim _row As DataRow
             For i As Integer = 0 To recdata.Rows.Count - 1
                 ' Slot columns use a three-digit suffix, e.g. shohin_nm001, so at most
                 ' item_cnt rows are written.
-                If i >= shohin_sum Then
+                If i >= shohin_slot_cnt Then
                     Exit For
                 End If
                 _row = recdata.Rows(i)
                 ' When more items exist than the layout has slots, the last slot gets only "☆"
                 ' and no other columns. For example, item_cnt 3 with 5 records prints items 1
                 ' and 2, and slot 3 shows "☆".
-                If shohin_sum > 1 AndAlso i + 1 = shohin_sum AndAlso shohin_sum < recdata.Rows.Count Then
+                If shohin_slot_cnt > 1 AndAlso i + 1 = shohin_slot_cnt AndAlso shohin_slot_cnt < recdata.Rows.Count Then
                     'レイアウトサイズに収まる最後の商品行の場合
                     printrow(String.Format("shohin_nm{0,3:D3}", i + 1)) = "☆"
                     Exit For
@@ -424,7 +424,7 @@ Partial Public Class ItemLabelPrintProcessor
                     printrow(String.Format("shohin_cd{0,3:D3}", i + 1)) = _row("shohin_cd")
                     printrow(String.Format("shohin_nm{0,3:D3}", i + 1)) = _row("shohin_nm")
 
-                    If (i = 0 AndAlso shohin_sum = 1 AndAlso shohin_sum < recdata.Rows.Count) Then 'レイアウトサイズに収まる最後の商品行の場合(品明細欄総数１行の場合)
+                    If (i = 0 AndAlso shohin_slot_cnt = 1 AndAlso shohin_slot_cnt < recdata.Rows.Count) Then 'レイアウトサイズに収まる最後の商品行の場合(品明細欄総数１行の場合)
                         printrow(String.Format("shohin_nm{0,3:D3}", i + 1)) = _row("shohin_nm").ToString + "　☆"
                     Else
                         printrow(String.Format("shohin_nm{0,3:D3}", i + 1)) = _row("shohin_nm")
@@ -500,11 +500,11 @@ Partial Public Class ItemLabelPrintProcessor
 
                 '語句を結合する
                 value = value + (getCustomizeData(1, _row, rowDetail))
-                If (rowDetail("break_kbn01").ToString().Equals("1")) Then value = value + vbCrLf
+                If (rowDetail("break_kbn01").ToString().Equals(Constants.BREAK_KBN)) Then value = value + vbCrLf
                 value = value + (getCustomizeData(2, _row, rowDetail))
-                If (rowDetail("break_kbn02").ToString().Equals("1")) Then value = value + vbCrLf
+                If (rowDetail("break_kbn02").ToString().Equals(Constants.BREAK_KBN)) Then value = value + vbCrLf
                 value = value + (getCustomizeData(3, _row, rowDetail))
-                If (rowDetail("break_kbn03").ToString().Equals("1")) Then value = value + vbCrLf
+                If (rowDetail("break_kbn03").ToString().Equals(Constants.BREAK_KBN)) Then value = value + vbCrLf
                 value = value + (getCustomizeData(4, _row, rowDetail))
 
                 'データフィールド
@@ -531,7 +531,7 @@ Partial Public Class ItemLabelPrintProcessor
         ' or "1". Any other value keeps their contents.
         Dim edit_kbn As String = configSet.Tables("T070SepDefLdgShtMstHer").Rows(0)("edit_kbn").ToString()
         Select Case (edit_kbn)
-            Case "0", "1"
+            Case FilePathUtility.EDIT_KBN_BASIC, FilePathUtility.EDIT_KBN_SIMPLE
                 printrow("Free01") = ""
                 printrow("Free02") = ""
                 printrow("Free03") = ""
@@ -591,10 +591,9 @@ Partial Public Class ItemLabelPrintProcessor
         Dim edit_design As String = configSet.Tables("T070SepDefLdgShtMstHer").Rows(0)("edit_kbn").ToString()  '編集範囲
         ' A comprint_no containing "#" always uses design scope "2" for the directory lookup,
         ' whatever edit_kbn says.
-        Select Case printid.Split(New Char() {"#"c}).Length > 1
-            Case True
-                edit_design = "2"
-        End Select
+        If printid.Split(New Char() {"#"c}).Length > 1 Then
+            edit_design = FilePathUtility.EDIT_KBN_DETAIL
+        End If
 
         Dim reportfilename As String = configSet.Tables("T070SepDefLdgShtMstHer").Rows(0)("report_file_nm").ToString()
 
@@ -743,8 +742,7 @@ Partial Public Class ItemLabelPrintProcessor
                 report.MarginLeft = CustomReportBase.CmToInch(CType(marginLeft, Single))
             End If
         Catch ex As Exception
-            Dim ex2 As New PrinterSettingException("プリンタ設定の取得に失敗しました。選択した送り状のプリンタ設定を確認してください。", ex)
-            Throw ex2
+            Throw New PrinterSettingException("プリンタ設定の取得に失敗しました。選択した送り状のプリンタ設定を確認してください。", ex)
         End Try
     End Sub
 
@@ -758,7 +756,7 @@ Partial Public Class ItemLabelPrintProcessor
     ''' <param name="configSet">設定データ</param>
     ''' <remarks></remarks>
     Private Shared Sub setControlStyle(ByVal report As DataDynamics.ActiveReports.ActiveReport, ByVal configSet As DataSet)
-        Dim editkbn As String = "2"
+        Dim editkbn As String = FilePathUtility.EDIT_KBN_DETAIL
         If configSet.Tables.Contains("T070SepDefLdgShtMstHer") Then
             If configSet.Tables("T070SepDefLdgShtMstHer").Rows.Count > 0 Then
                 editkbn = configSet.Tables("T070SepDefLdgShtMstHer").Rows(0)("edit_kbn").ToString()
@@ -767,7 +765,7 @@ Partial Public Class ItemLabelPrintProcessor
 
         ' Fonts are applied only for edit_kbn "1". When there is no header row, "2" is assumed
         ' and the layout's own fonts are kept.
-        If editkbn.Equals("1") Then
+        If editkbn.Equals(FilePathUtility.EDIT_KBN_SIMPLE) Then
             If configSet.Tables.Contains("T070SepDefLdgShtMstBDw") Then
                 For Each dr As DataRow In configSet.Tables("T070SepDefLdgShtMstBDw").Rows
                     Dim fontName As String = dr("font_nm").ToString()

@@ -1072,7 +1072,7 @@ Public Class LabelPrintService
                 info2tsuisekiNoKey.KamotsuShohinCode = kamotsuShohinCD
                 info2tsuisekiNoKey.TsuisekiNoShikibetsuCode = tsuisekiNoShikibetsuCD
                 info2tsuisekiNoKey.KanriNo = kanriNo
-                info2tsuisekiNoKey.PaymentType = ItemLabelPrintProcessor.IsPayOutTsuisekiNo(row)
+                info2tsuisekiNoKey.PaymentType = ItemLabelPrintProcessor.GetTsuisekiNoPaymentType(row)
                 allInfo.Add(info2tsuisekiNoKey)
 
                 row("TsuisekiNoShikibetsuCD") = tsuisekiNoShikibetsuCD

@@ -55,7 +55,7 @@ Public Class LabelPrintService
     Public m_TrayNm As String = String.Empty
 
     ''' <summary>
-    ''' 印刷枚数
+    ''' 最初のページで飛ばすラベル面数
     ''' </summary>
     Public m_SkipLabels As Integer = 0
     ''' <summary>
@@ -224,7 +224,7 @@ Public Class LabelPrintService
         Dim dataOffSet As Integer = 0
         Dim bPrintLoop As Boolean = True
         Dim pData As DataTable = data.Copy
-        Dim strDataPos As Integer = 0
+        Dim carryOverCount As Integer = 0
         Dim newData As DataTable = data.Clone
         Dim newPrintDataTbl As DataTable = Nothing
         Dim bFirst As Boolean = True
@@ -260,20 +260,20 @@ Public Class LabelPrintService
             Else
                 pData.Clear()
                 newData.Clear()
-                Dim iEndPos As Integer = dataOffSet + (PrintDataCnt - strDataPos) - m_SkipLabels
-                If dataOffSet + (PrintDataCnt - strDataPos) - m_SkipLabels > data.Rows.Count Then
+                Dim iEndPos As Integer = dataOffSet + (PrintDataCnt - carryOverCount) - m_SkipLabels
+                If dataOffSet + (PrintDataCnt - carryOverCount) - m_SkipLabels > data.Rows.Count Then
                     iEndPos = data.Rows.Count
                 End If
-                strDataPos = 0
+                carryOverCount = 0
                 If iEndPos < data.Rows.Count Then
-                    Dim ovsUketori As Integer
-                    Dim ovsUketoriEdaNo As Integer
-                    ovsUketori = Integer.Parse("0" & Core.ReplaceNullValueAsString(data.Rows(iEndPos - 1).Item("yuso_kosu"), String.Empty))
-                    ovsUketoriEdaNo = Integer.Parse("0" & Core.ReplaceNullValueAsString(data.Rows(iEndPos - 1).Item("yuso_kosu_eda_no"), String.Empty))
-                    If ovsUketori > 1 Then
-                        If ovsUketoriEdaNo < ovsUketori Then
-                            strDataPos = ovsUketori - ovsUketoriEdaNo
-                            iEndPos += strDataPos
+                    Dim yusoKosu As Integer
+                    Dim yusoKosuEdaNo As Integer
+                    yusoKosu = Integer.Parse("0" & Core.ReplaceNullValueAsString(data.Rows(iEndPos - 1).Item("yuso_kosu"), String.Empty))
+                    yusoKosuEdaNo = Integer.Parse("0" & Core.ReplaceNullValueAsString(data.Rows(iEndPos - 1).Item("yuso_kosu_eda_no"), String.Empty))
+                    If yusoKosu > 1 Then
+                        If yusoKosuEdaNo < yusoKosu Then
+                            carryOverCount = yusoKosu - yusoKosuEdaNo
+                            iEndPos += carryOverCount
                         End If
                     End If
                 Else
@@ -282,7 +282,7 @@ Public Class LabelPrintService
 
                 For index As Integer = dataOffSet To iEndPos - 1
                     pData.Rows.Add(data.Rows(index).ItemArray)
-                    If index > iEndPos - 1 - strDataPos Then
+                    If index > iEndPos - 1 - carryOverCount Then
                         newData.Rows.Add(data.Rows(index).ItemArray)
                     End If
                 Next
@@ -308,7 +308,6 @@ Public Class LabelPrintService
                         If info.IsPaperEndCheck Then
                             endTsuisekiNo = Core.ReplaceNullValueAsLong(info.EndTsuisekiNo.Substring(0, info.EndTsuisekiNo.Length - 1), Long.MaxValue)
                         End If
-                        Dim updateCnt As Integer = 0
                         Dim rowIndex As Integer = 0
                         Dim tsuisekiNoHash As New Dictionary(Of String, DataRow)
                         Dim work As Decimal = CType(baseTsuisekiNo, Decimal)
@@ -392,7 +391,7 @@ Public Class LabelPrintService
                 itemCntData.AcceptChanges()
                 newPrintDataTbl = Nothing
             End If
-            If strDataPos > 0 Then
+            If carryOverCount > 0 Then
                 newPrintDataTbl = itemCntData.Clone
                 For Each row As DataRow In newData.Rows
                     Dim kanri_no As String = Core.ReplaceNullValueAsString(row.Item("kanri_no"), String.Empty)
@@ -475,19 +474,19 @@ Public Class LabelPrintService
             End If
 
 
-            Dim testIfvalue As Integer = 0
+            Dim printPhase As Integer = 0
             If Not bPrintLoop AndAlso bFirst Then
             Else
                 If Not bPrintLoop Then
-                    testIfvalue = 3
+                    printPhase = 3
                 ElseIf bFirst Then
-                    testIfvalue = 1
+                    printPhase = 1
                 Else
-                    testIfvalue = 2
+                    printPhase = 2
                 End If
             End If
             fncModule.TrnData = itemCntData
-            If print(Not isPreview, Nothing, True, info.TsuisekiNoFormat, CType(info.TsuisekiNoLength, Integer), bHaisitei, PrintCustomerBarcode, testIfvalue) Then
+            If print(Not isPreview, Nothing, True, info.TsuisekiNoFormat, CType(info.TsuisekiNoLength, Integer), bHaisitei, PrintCustomerBarcode, printPhase) Then
                 m_SkipLabels = 0
                 bFirst = False
                 If Not isPreview Then
@@ -523,14 +522,14 @@ Public Class LabelPrintService
                                 For i As Integer = 0 To UpdAllData.Count - 1
 
                                     Dim tempTable As DataTable
-                                    Dim strPrtNoCln As String
+                                    Dim yubinSbt As String
 
                                     tempTable = DirectCast(UpdAllData.Values.Cast(Of Object)().ElementAtOrDefault(i), DataTable)
 
-                                    strPrtNoCln = tempTable.Rows(0)("yubin_sbt").ToString.Trim()
+                                    yubinSbt = tempTable.Rows(0)("yubin_sbt").ToString.Trim()
 
                                     If Not isPreview AndAlso
-                                        (strPrtNoCln = "7" Or strPrtNoCln = "8") AndAlso
+                                        (yubinSbt = "7" Or yubinSbt = "8") AndAlso
                                         m_tsuisekiNoPayingType = "1" Then
                                         If bPrintConfirm Then
                                             Dim msg As String = MessageManger.GetMessage("I0742010025", "配達時間帯指定郵便控")
@@ -627,11 +626,11 @@ Public Class LabelPrintService
 
             End If
 
-            Dim htFee As New Hashtable
+            Dim htReportTypeNm As New Hashtable
             Dim before_print_no As String = String.Empty
             Dim before_eda_no As Integer = 0
 
-            Dim daibiki_Table As DataTable = SettingMaster.GetCodeList("48")
+            Dim localSettingData As DataTable = SettingMaster.GetCodeList("48")
             Dim lngUserId As String = SqlHelper.ConvertSqlDataToLng()
             Dim PtnInputCode As String = String.Empty
             Dim pCodMst As New Hashtable
@@ -678,7 +677,7 @@ Public Class LabelPrintService
                     Dim daibikiMethod As String = Core.ReplaceNullValueAsString(daibikiRow("daibiki_sokin_kbn"), String.Empty)
                     If Not ItemLabelPrintProcessor.IsNullOrWhiteSpace(daibikiMethod) Then
                         m_daibikiSokinKubun = daibikiMethod.Trim()
-                        Dim pntr_nm As String = String.Empty
+                        Dim kanyusya_nm As String = String.Empty
                         Dim furikae_account1 As String = String.Empty
                         Dim furikae_account2 As String = String.Empty
                         Dim furikae_account3 As String = String.Empty
@@ -687,19 +686,19 @@ Public Class LabelPrintService
                             Case "1" ' 郵便振替（送り主）
                             Case "2", "3"
                                 '振替口座
-                                pntr_nm = daibikiRow.Item("kanyusya_nm").ToString
+                                kanyusya_nm = daibikiRow.Item("kanyusya_nm").ToString
                                 furikae_account1 = Core.ReplaceNullValueAsString(daibikiRow("furikae_account1"), String.Empty)
                                 furikae_account2 = Core.ReplaceNullValueAsString(daibikiRow("furikae_account2"), String.Empty)
                                 furikae_account3 = Core.ReplaceNullValueAsString(daibikiRow("furikae_account3"), String.Empty)
                             Case "4"
                                 '総合振込
-                                pntr_nm = daibikiRow.Item("kanyusya_nm").ToString
+                                kanyusya_nm = daibikiRow.Item("kanyusya_nm").ToString
                                 furikae_account1 = Core.ReplaceNullValueAsString(daibikiRow("sogo_account1"), String.Empty)
                                 furikae_account2 = Core.ReplaceNullValueAsString(daibikiRow("sogo_account2"), String.Empty)
                                 furikae_account3 = Core.ReplaceNullValueAsString(daibikiRow("sogo_account3"), String.Empty)
                         End Select
 
-                        printData("kanyusya_nm") = pntr_nm
+                        printData("kanyusya_nm") = kanyusya_nm
                         If Not ItemLabelPrintProcessor.IsNullOrWhiteSpace(furikae_account1) AndAlso Not ItemLabelPrintProcessor.IsNullOrWhiteSpace(furikae_account3) Then
                             printData("furikae_account") = String.Format("{0,-5}{1,-1}{2,-8}", furikae_account1, furikae_account2, furikae_account3)
                             printData("sogo_account") = String.Format("{0,-5}{1,-1}{2,-8}", furikae_account1, furikae_account2, furikae_account3)
@@ -709,12 +708,12 @@ Public Class LabelPrintService
                 End If
 
                 Dim kanri_no As String = printData("kanri_no").ToString
-                Dim comprint_no As String = printData("meisai_no").ToString
+                Dim meisai_no As String = printData("meisai_no").ToString
 
                 '明細データ取得
                 Dim DetailTable As DataTable = Nothing
 
-                If fncModule.SelectDetailData(Accesser, kanri_no, comprint_no, DetailTable) Then
+                If fncModule.SelectDetailData(Accesser, kanri_no, meisai_no, DetailTable) Then
                     '帳票定義情報の取得
                     Dim comprint_no_pre As String = printData("print_no").ToString()
 
@@ -734,14 +733,14 @@ Public Class LabelPrintService
                     End If
 
                     Dim report_type_nm As String = String.Empty
-                    If htFee(comprint_no_pre) Is Nothing Then
+                    If htReportTypeNm(comprint_no_pre) Is Nothing Then
                         Dim tempDtOrg As DataTable = DefaultLedgerSheetMaster.FindByPrimaryKey(comprint_no_pre)
                         If tempDtOrg.Rows.Count > 0 Then
                             report_type_nm = Core.ReplaceNullValueAsString(tempDtOrg(0).Item("report_type_nm"), String.Empty)
-                            htFee.Add(comprint_no_pre, report_type_nm)
+                            htReportTypeNm.Add(comprint_no_pre, report_type_nm)
                         End If
                     Else
-                        report_type_nm = Core.ReplaceNullValueAsString(htFee(comprint_no_pre), String.Empty)
+                        report_type_nm = Core.ReplaceNullValueAsString(htReportTypeNm(comprint_no_pre), String.Empty)
                     End If
 
                     Dim EntCode As String = String.Empty
@@ -797,12 +796,9 @@ Public Class LabelPrintService
                     End If
 
                     ' 2014/12/02 現在 お届け先郵便番号　=> 配達点　名称　取得（関数）
-                    Dim work As String
                     Dim haitatsuten As String
 
-                    work = SqlUtility.GetValue(Of String)(printData, "todoke_kokyaku_zip")
-
-                    haitatsuten = StoreNameUtility.SelectHaitatsutenName(work)
+                    haitatsuten = StoreNameUtility.SelectHaitatsutenName(SqlUtility.GetValue(Of String)(printData, "todoke_kokyaku_zip"))
 
                     Dim UketsuketenName As String
 
@@ -810,30 +806,30 @@ Public Class LabelPrintService
                     '受付店名称は出力先から取得（発行者名情報）
                     Dim StrSaki As String
                     Dim StrMoto As String
-                    Dim InFlg As String
+                    Dim syukaRenkeiKbn As String
 
                     StrMoto = Core.ReplaceNullValueAsString(printData("moto_commember_id"), String.Empty)
                     StrSaki = Core.ReplaceNullValueAsString(printData("saki_com_member_id"), String.Empty)
-                    InFlg = Core.ReplaceNullValueAsString(printData("syuka_renkei_kbn"), String.Empty)
+                    syukaRenkeiKbn = Core.ReplaceNullValueAsString(printData("syuka_renkei_kbn"), String.Empty)
 
 
                     UketsuketenName = String.Empty
                     If (String.IsNullOrEmpty(StrSaki) OrElse
                         StrSaki.Equals(SystemContext.ComMemberID)) AndAlso
-                        Not (InFlg.Equals("1") OrElse InFlg.Equals("2")) Then
+                        Not (syukaRenkeiKbn.Equals("1") OrElse syukaRenkeiKbn.Equals("2")) Then
 
                         '正常データ
                         UketsuketenName = PtnInputCode
 
                     ElseIf StrMoto.Equals(SystemContext.ComMemberID) AndAlso
                         Not StrSaki.Equals(SystemContext.ComMemberID) AndAlso
-                        Not (InFlg.Equals("1") OrElse InFlg.Equals("2")) Then
+                        Not (syukaRenkeiKbn.Equals("1") OrElse syukaRenkeiKbn.Equals("2")) Then
                         '他協会データ他協会から取り込んで印刷するのはエラー
                         '印刷は可能だが追跡番号発行はＮＧ、取込データの場合は追跡番号を発行しない
                         UketsuketenName = PtnInputCode
                     ElseIf String.IsNullOrEmpty(StrSaki) Then
                         '出荷データを取り込んだ場合で、出荷先が未入力の場合
-                        If InFlg.Equals("1") OrElse InFlg.Equals("2") Then
+                        If syukaRenkeiKbn.Equals("1") OrElse syukaRenkeiKbn.Equals("2") Then
                             UketsuketenName = Core.ReplaceNullValueAsString(printData("lin_shop_nm"), String.Empty)
                         End If
 
@@ -876,7 +872,7 @@ Public Class LabelPrintService
                         printW.PaymentType = LblPrtMemberPytMtdCod
                         printW.syuka_input_pattern_cd = syuka_input_pattern_cd
 
-                        printW.LocalSettingData = daibiki_Table
+                        printW.LocalSettingData = localSettingData
 
                         printW.HaitatsutenName = haitatsuten
 
@@ -934,13 +930,13 @@ Public Class LabelPrintService
 
         Dim Ent_EntCod As String = EntCod
         Dim Ent_BesCod As String = BesCod
-        Dim Eny_Dep001Cod As String = Dep001Cod
+        Dim Ent_Dep001Cod As String = Dep001Cod
         Dim Ent_Dep002Cod As String = Dep002Cod
         Dim Ent_kamotsuShohinCode As String = kamotsuShohinCode
         Dim Ent_LabelPrintShohinCode As String = LabelPrintShohinCode
-        Dim End_LblPrtMemberPytMtdCod As String = LblPrtMemberPytMtdCod
-        Dim End_LbrCorCod As String = LbrCorCod
-        Dim End_LbrOBsCod As String = LbrOBsCod
+        Dim Ent_LblPrtMemberPytMtdCod As String = LblPrtMemberPytMtdCod
+        Dim Ent_LbrCorCod As String = LbrCorCod
+        Dim Ent_LbrOBsCod As String = LbrOBsCod
 
         Dim oTranInfo As DeliveryPlanTransaction.T070DpcPlnTrxData
         ' 引数設定
@@ -1021,25 +1017,25 @@ Public Class LabelPrintService
         If bRet Then
             Ent_EntCod = TempDt.Rows(0)("fpd_ent_cod").ToString
             Ent_BesCod = TempDt.Rows(0)("fpd_bes_cod").ToString
-            Eny_Dep001Cod = TempDt.Rows(0)("fpd_dep001_cod").ToString
+            Ent_Dep001Cod = TempDt.Rows(0)("fpd_dep001_cod").ToString
             Ent_Dep002Cod = TempDt.Rows(0)("fpd_dep002_cod").ToString
             Ent_kamotsuShohinCode = pTsukGaiNo("kamotsu_shohin_cd").ToString
             Ent_LabelPrintShohinCode = pTsukGaiNo("label_print_shohin_cd").ToString
-            End_LblPrtMemberPytMtdCod = TempDt.Rows(0)("fpd_LblPrtMemberPytMtdCod").ToString
-            End_LbrCorCod = TempDt.Rows(0)("fd_LbrCorCod").ToString
-            End_LbrOBsCod = TempDt.Rows(0)("fd_LbrOBsCod").ToString
+            Ent_LblPrtMemberPytMtdCod = TempDt.Rows(0)("fpd_LblPrtMemberPytMtdCod").ToString
+            Ent_LbrCorCod = TempDt.Rows(0)("fd_LbrCorCod").ToString
+            Ent_LbrOBsCod = TempDt.Rows(0)("fd_LbrOBsCod").ToString
 
         End If
 
         EntCod = Ent_EntCod
         BesCod = Ent_BesCod
-        Dep001Cod = Eny_Dep001Cod
+        Dep001Cod = Ent_Dep001Cod
         Dep002Cod = Ent_Dep002Cod
         kamotsuShohinCode = Ent_kamotsuShohinCode
         LabelPrintShohinCode = Ent_LabelPrintShohinCode
-        LblPrtMemberPytMtdCod = End_LblPrtMemberPytMtdCod
-        LbrCorCod = End_LbrCorCod
-        LbrOBsCod = End_LbrOBsCod
+        LblPrtMemberPytMtdCod = Ent_LblPrtMemberPytMtdCod
+        LbrCorCod = Ent_LbrCorCod
+        LbrOBsCod = Ent_LbrOBsCod
 
         Return bRet
 
@@ -1242,10 +1238,10 @@ Public Class LabelPrintService
                     Next
                 End If
 
-                Dim frn As Integer = data.AsEnumerable().Count(Function(currow As DataRow) _
+                Dim existingTsuisekiNoCount As Integer = data.AsEnumerable().Count(Function(currow As DataRow) _
                             Not Core.IsNullOrWhiteSpace(currow("tsuiseki_no").ToString()))
 
-                If frn + tsuisekiHash.Count <= 0 OrElse Not isScanTsuisekiNo Then
+                If existingTsuisekiNoCount + tsuisekiHash.Count <= 0 OrElse Not isScanTsuisekiNo Then
                     Exit Do
                 End If
 
@@ -1268,7 +1264,7 @@ Public Class LabelPrintService
                 End If
                 Accesser.Commit()
 
-                If tsuisekiHash.Count = 0 AndAlso frn > 0 Then
+                If tsuisekiHash.Count = 0 AndAlso existingTsuisekiNoCount > 0 Then
                     Throw New Exception("TsuisekiNoExistOverlap")
                 End If
 
@@ -1391,7 +1387,7 @@ Public Class LabelPrintService
                     Dim rowMethod As DataRow = HakkoData.Rows(0)
                     Dim daibikiMethod As String = Core.ReplaceNullValueAsString(rowMethod("daibiki_sokin_kbn"), String.Empty)
                     If Not ItemLabelPrintProcessor.IsNullOrWhiteSpace(daibikiMethod) Then
-                        Dim pntr_nm As String = String.Empty
+                        Dim kanyusya_nm As String = String.Empty
                         Dim furikae_account1 As String = String.Empty
                         Dim furikae_account2 As String = String.Empty
                         Dim furikae_account3 As String = String.Empty
@@ -1400,19 +1396,19 @@ Public Class LabelPrintService
                             Case "1" ' 郵便振替（送り主）
                             Case "2", "3"
                                 '振替口座
-                                pntr_nm = rowMethod.Item("kanyusya_nm").ToString
+                                kanyusya_nm = rowMethod.Item("kanyusya_nm").ToString
                                 furikae_account1 = Core.ReplaceNullValueAsString(rowMethod("furikae_account1"), String.Empty)
                                 furikae_account2 = Core.ReplaceNullValueAsString(rowMethod("furikae_account2"), String.Empty)
                                 furikae_account3 = Core.ReplaceNullValueAsString(rowMethod("furikae_account3"), String.Empty)
                             Case "4"
                                 '総合振込
-                                pntr_nm = rowMethod.Item("kanyusya_nm").ToString
+                                kanyusya_nm = rowMethod.Item("kanyusya_nm").ToString
                                 furikae_account1 = Core.ReplaceNullValueAsString(rowMethod("sogo_account1"), String.Empty)
                                 furikae_account2 = Core.ReplaceNullValueAsString(rowMethod("sogo_account2"), String.Empty)
                                 furikae_account3 = Core.ReplaceNullValueAsString(rowMethod("sogo_account3"), String.Empty)
                         End Select
 
-                        row("kanyusya_nm") = pntr_nm
+                        row("kanyusya_nm") = kanyusya_nm
                         If Not ItemLabelPrintProcessor.IsNullOrWhiteSpace(furikae_account1) AndAlso Not ItemLabelPrintProcessor.IsNullOrWhiteSpace(furikae_account3) Then
                             row("furikae_account") = String.Format("{0,-5}{1,-1}{2,-8}", furikae_account1, furikae_account2, furikae_account3)
                             row("sogo_account") = String.Format("{0,-5}{1,-1}{2,-8}", furikae_account1, furikae_account2, furikae_account3)
@@ -1489,14 +1485,14 @@ Public Class LabelPrintService
 
         Dim bRet As Boolean = True
 
-        Dim bRetTuisekino As String = String.Empty
+        Dim tsuisekiNoFormat As String = String.Empty
 
-        Dim bRetCnt As Integer = 20
+        Dim tsuisekiNoLength As Integer = 20
 
-        Dim daibiki_Table As DataTable = PrintLabelConfigEntity.SelectData(comPrintNo)
-        If Not daibiki_Table Is Nothing AndAlso daibiki_Table.Rows.Count > 0 Then
-            bRetTuisekino = daibiki_Table.Rows(0)("yobi2_kbn").ToString()
-            bRetCnt = Integer.Parse(daibiki_Table.Rows(0)("yobi3_kbn").ToString(), NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture)
+        Dim labelConfig As DataTable = PrintLabelConfigEntity.SelectData(comPrintNo)
+        If Not labelConfig Is Nothing AndAlso labelConfig.Rows.Count > 0 Then
+            tsuisekiNoFormat = labelConfig.Rows(0)("yobi2_kbn").ToString()
+            tsuisekiNoLength = Integer.Parse(labelConfig.Rows(0)("yobi3_kbn").ToString(), NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture)
         End If
 
         m_UsrLinMst = T070UsrLinMst.GetUserLinMstData()
@@ -1559,7 +1555,7 @@ Public Class LabelPrintService
         If bRet Then
             ' プレビュー印刷処理
             Try
-                bRet = print(False, Nothing, False, bRetTuisekino, bRetCnt, False, True, 0)
+                bRet = print(False, Nothing, False, tsuisekiNoFormat, tsuisekiNoLength, False, True, 0)
 
                 If bRet AndAlso _report IsNot Nothing Then
                     PrintPreviewForm.ShowViewer(_report)
@@ -1664,13 +1660,13 @@ Public Class LabelPrintService
                     End If
                 End If
 
-                Dim JuryosyoComPrintEdaNo As String
-                Dim JuryosyoComPrintNo As String
+                Dim comPrintEdaNo As String
+                Dim comPrintNo As String
 
-                JuryosyoComPrintNo = key("comprint_no").ToString
-                JuryosyoComPrintEdaNo = key("comprint_eda_no").ToString
+                comPrintNo = key("comprint_no").ToString
+                comPrintEdaNo = key("comprint_eda_no").ToString
 
-                reportCode = JuryosyoComPrintNo
+                reportCode = comPrintNo
                 '帳票定義変わる場合
 
                 If Not beforeReportCode.Equals(reportCode) Then
@@ -1686,9 +1682,9 @@ Public Class LabelPrintService
                                 For Each juryosyo As DataRow In juryoshodata.Rows
                                     Dim jyt_temp_kanri_no As String = Core.ReplaceNullValueAsString(juryosyo("kanri_no"), String.Empty)
                                     Dim jyt_temp_juryosyo_id As String = Core.ReplaceNullValueAsString(juryosyo("juryosyo_id"), String.Empty)
-                                    Dim rows213 As DataRow() = printTable.Select("kanri_no = '" & jyt_temp_kanri_no & "'")
-                                    For Each row213 As DataRow In rows213
-                                        row213("juryosyo_id") = jyt_temp_juryosyo_id
+                                    Dim kanriNoRows As DataRow() = printTable.Select("kanri_no = '" & jyt_temp_kanri_no & "'")
+                                    For Each kanriNoRow As DataRow In kanriNoRows
+                                        kanriNoRow("juryosyo_id") = jyt_temp_juryosyo_id
                                     Next
                                 Next
                             End If
@@ -1718,7 +1714,7 @@ Public Class LabelPrintService
                         ' 帳票定義の取得
                         Dim reportDefineData As DataTable = Nothing
 
-                        If Not fncModule.selectReportDefineData(JuryosyoComPrintNo, reportDefineData) Then
+                        If Not fncModule.selectReportDefineData(comPrintNo, reportDefineData) Then
                             bRet = False
                             Exit For
                         End If
@@ -1745,7 +1741,7 @@ Public Class LabelPrintService
                         ' ラベル設定の取得
                         Dim labelSettingData As DataTable = Nothing
 
-                        If Not fncModule.selectLabelSettingData(JuryosyoComPrintNo, labelSettingData) Then
+                        If Not fncModule.selectLabelSettingData(comPrintNo, labelSettingData) Then
                             bRet = False
                             Exit For
                         End If
@@ -1753,7 +1749,7 @@ Public Class LabelPrintService
                         ' プリンタ設定の取得
                         Dim printerSettingData As DataTable = Nothing
 
-                        If Not fncModule.selectPrinterSettingData(JuryosyoComPrintNo, CInt(JuryosyoComPrintEdaNo), printerSettingData) Then
+                        If Not fncModule.selectPrinterSettingData(comPrintNo, CInt(comPrintEdaNo), printerSettingData) Then
                             bRet = False
                             Exit For
                         End If
@@ -1767,8 +1763,8 @@ Public Class LabelPrintService
                                 newRows("com_pc_id") = SystemContext.ComPcID
                                 newRows("login_group_id") = SystemContext.LoginGroupID
                                 newRows("login_user_id") = SystemContext.LoginUserID
-                                newRows("comprint_no") = JuryosyoComPrintNo
-                                newRows("comprint_eda_no") = JuryosyoComPrintEdaNo
+                                newRows("comprint_no") = comPrintNo
+                                newRows("comprint_eda_no") = comPrintEdaNo
                                 newRows("yohaku_top") = 0
                                 newRows("yohaku_left") = 0
                                 printerSettingData.Rows.Add(newRows)
@@ -1787,7 +1783,7 @@ Public Class LabelPrintService
                         ' 帳票定義ヘッダーの取得
                         Dim reportDefineHeaderData As DataTable = Nothing
 
-                        If Not fncModule.selectReportDefineHeaderData(JuryosyoComPrintNo, CInt(JuryosyoComPrintEdaNo), reportDefineHeaderData) Then
+                        If Not fncModule.selectReportDefineHeaderData(comPrintNo, CInt(comPrintEdaNo), reportDefineHeaderData) Then
                             bRet = False
                             Exit For
                         End If
@@ -1795,7 +1791,7 @@ Public Class LabelPrintService
                         ' 帳票定義詳細の取得
                         Dim reportDefineDetailData As DataTable = Nothing
 
-                        If Not fncModule.selectReportDefineDetailData(JuryosyoComPrintNo, CInt(JuryosyoComPrintEdaNo), reportDefineDetailData) Then
+                        If Not fncModule.selectReportDefineDetailData(comPrintNo, CInt(comPrintEdaNo), reportDefineDetailData) Then
                             bRet = False
                             Exit For
                         End If
@@ -1832,12 +1828,12 @@ Public Class LabelPrintService
                 printRow("hassomoto2") = String.Empty '出力元住所２を初期化
 
                 '2016/03/23追加 マスタ連携対応に伴う変更
-                Dim printLableRow As DataTable
-                printLableRow = reportData.Tables("T070PrtLblCnfMst")
+                Dim labelConfigTable As DataTable
+                labelConfigTable = reportData.Tables("T070PrtLblCnfMst")
 
                 '入力した人（印刷をする人）の情報を取得する
-                If printLableRow.Rows.Count > 0 AndAlso
-                    Core.ReplaceNullValueAsString(printLableRow.Rows(0).Item("convenience_uketori_kbn"), String.Empty).Equals("1") Then
+                If labelConfigTable.Rows.Count > 0 AndAlso
+                    Core.ReplaceNullValueAsString(labelConfigTable.Rows(0).Item("convenience_uketori_kbn"), String.Empty).Equals("1") Then
 
                     Dim strUsrLinID As String = Core.ReplaceNullValueAsString(workRow("login_user_id"), String.Empty).Trim
                     Dim UserAllRows As DataRow()
@@ -1885,8 +1881,7 @@ Public Class LabelPrintService
                     printRow("branch_kokyaku_tel") = kokyaku_tel
 
                     Dim zipTmp As String = kokyaku_zip.Replace("-", "")
-                    Dim HasakiZipNo As Integer = zipTmp.Length
-                    If HasakiZipNo > 0 Then
+                    If zipTmp.Length > 0 Then
                         For j As Integer = 0 To zipTmp.Length - 1
                             printRow("branch_kokyaku_zip_" & (j + 1).ToString()) = zipTmp.Substring(j, 1)
                         Next
@@ -1925,11 +1920,11 @@ Public Class LabelPrintService
                 If m_Ittai Then
                     printRow("ittai_okurijoprint_flg") = "1"
 
-                    Dim TenOverMeisaiLoopFlg As Integer = 0
+                    Dim tenOverMeisaiCount As Integer = 0
 
-                    TenOverMeisaiLoopFlg = (tempDtOrg.Rows.Count - 1) \ 10
+                    tenOverMeisaiCount = (tempDtOrg.Rows.Count - 1) \ 10
 
-                    For intenoverloop As Integer = 0 To TenOverMeisaiLoopFlg - 1
+                    For intenoverloop As Integer = 0 To tenOverMeisaiCount - 1
 
                         Dim newRow As DataRow = printTable.NewRow()
 
@@ -1972,9 +1967,9 @@ Public Class LabelPrintService
                         For Each juryosyo As DataRow In juryoshodata.Rows
                             Dim jyt_temp_kanri_no As String = Core.ReplaceNullValueAsString(juryosyo("kanri_no"), String.Empty)
                             Dim jyt_temp_juryosyo_id As String = Core.ReplaceNullValueAsString(juryosyo("juryosyo_id"), String.Empty)
-                            Dim rows213 As DataRow() = printTable.Select("kanri_no = '" & jyt_temp_kanri_no & "'")
-                            For Each row213 As DataRow In rows213
-                                row213("juryosyo_id") = jyt_temp_juryosyo_id
+                            Dim kanriNoRows As DataRow() = printTable.Select("kanri_no = '" & jyt_temp_kanri_no & "'")
+                            For Each kanriNoRow As DataRow In kanriNoRows
+                                kanriNoRow("juryosyo_id") = jyt_temp_juryosyo_id
                             Next
                         Next
                     End If

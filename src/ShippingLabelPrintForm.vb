@@ -157,7 +157,7 @@ Public Class ShippingLabelPrintForm
         m_Controls.Add(endTsuisekiNoText)
         m_Controls.Add(newStartTsuisekiNoText)
         m_Controls.Add(prePrintCheckBox)
-        Dim PlsCheck As Boolean = False
+        Dim printCustomerBarcodeEnabled As Boolean = False
         If Not String.IsNullOrEmpty(ComPrintNo) Then
             '設定ファイル情報取得
             Dim dt As DataTable = PrintLabelConfigEntity.SelectData(ComPrintNo)
@@ -169,7 +169,7 @@ Public Class ShippingLabelPrintForm
                 TsuisekiNoLength = Utility.Core.ReplaceNullValueAsInteger(dt.Rows(0).Item("yobi3_kbn"), 0)
                 CheckDigitType = Utility.Core.ReplaceNullValueAsString(dt.Rows(0).Item("yobi4_kbn"), String.Empty).Trim
                 TsuisekiNoPayingType = Utility.Core.ReplaceNullValueAsString(dt.Rows(0).Item("yobi5_kbn"), String.Empty).Trim
-                PlsCheck = Utility.Core.ReplaceNullValueAsString(dt.Rows(0).Item("yobi7_kbn"), String.Empty).Trim.Equals("1")
+                printCustomerBarcodeEnabled = Utility.Core.ReplaceNullValueAsString(dt.Rows(0).Item("yobi7_kbn"), String.Empty).Trim.Equals("1")
 
                 If ComPrintNo.Trim.Equals("1100740") Or ComPrintNo.Trim.Equals("1100740001") Then '返品ラベル
                     lblNote1.Visible = True
@@ -186,8 +186,8 @@ Public Class ShippingLabelPrintForm
             If ComPrintNo.Split("#"c).Length > 1 Then
                 editionNo = Integer.Parse(ComPrintNo.Split("#"c)(1))
             End If
-            Dim npfOutPrtEdaNo As Integer = EntT070SepDefLdgShtMstHer.SelectComPrintEdaNo(Byd.Connection.DataAccess.GetInstance, ComPrintNo, editionNo)
-            Dim dtPrinterInfo As DataTable = EntT070MstPrintrStg.SelectPrinterSettingData(ComPrintNo, npfOutPrtEdaNo)
+            Dim comPrintEdaNo As Integer = EntT070SepDefLdgShtMstHer.SelectComPrintEdaNo(Byd.Connection.DataAccess.GetInstance, ComPrintNo, editionNo)
+            Dim dtPrinterInfo As DataTable = EntT070MstPrintrStg.SelectPrinterSettingData(ComPrintNo, comPrintEdaNo)
             If dtPrinterInfo.Rows.Count > 0 Then
                 PrinterName = Utility.Core.ReplaceNullValueAsString(dtPrinterInfo.Rows(0)("printer_nm"), String.Empty)
                 TrayCd = Utility.Core.ReplaceNullValueAsString(dtPrinterInfo.Rows(0)("tray_cd"), String.Empty).Trim
@@ -210,10 +210,10 @@ Public Class ShippingLabelPrintForm
             ' here. Quotes are escaped because the name is placed inside a DataTable.Select
             ' filter.
             If printerNameListSource.Select("printer_nm = '" & Utility.SqlHelper.ConvertSingleQuot(Utility.Core.ReplaceNullValueAsString(dr("printer_nm"), String.Empty)) & "'").Length = 0 Then
-                Dim dt As DataRow = printerNameListSource.NewRow
-                dt("printer_nm") = dr("printer_nm")
-                dt("printer_name") = dr("printer_nm")
-                printerNameListSource.Rows.Add(dt)
+                Dim newRow As DataRow = printerNameListSource.NewRow
+                newRow("printer_nm") = dr("printer_nm")
+                newRow("printer_name") = dr("printer_nm")
+                printerNameListSource.Rows.Add(newRow)
                 printerNameListSource.AcceptChanges()
             End If
         Next
@@ -343,20 +343,20 @@ Public Class ShippingLabelPrintForm
                 Dim dr As DataRow = Nothing
                 Dim dt_backup As New DataTable
                 Dim tmp_backup As String = String.Empty
-                Dim dtSyukasaki As List(Of Object) = Nothing
+                Dim sortedDetailRows As List(Of Object) = Nothing
                 Dim cd As String = String.Empty
                 ' From here the label count is rebuilt per consignment, and the per-page ceiling
                 ' computed above is discarded.
                 fudatasu = 0
                 For i As Integer = 0 To PrintData.Rows.Count - 1
                     Dim p As DataRow = PrintData.Rows(i)
-                    Dim addwhere As String = p("kanri_no").ToString.Trim
+                    Dim kanriNo As String = p("kanri_no").ToString.Trim
                     Dim p_kosu As Long = Utility.Core.ReplaceNullValueAsLong(p("yuso_kosu_eda_no"), 0)
                     ' A null yuso_kosu_eda_no reads as 0, so it takes the detail lookup path.
                     ' Values of 2 or more count as exactly one label.
                     If p_kosu < 2 Then
                         '複数の送り情報を持つ
-                        Dim addwhere2 As String = "and kanri_no = '" & Utility.SqlHelper.ConvertSingleQuot(addwhere) & "'"
+                        Dim addwhere2 As String = "and kanri_no = '" & Utility.SqlHelper.ConvertSingleQuot(kanriNo) & "'"
                         '二件目以降を取得用
                         Dim dtD070DpcPlnTrxBDw As New DataTable
                         dtD070DpcPlnTrxBDw = Z01I01V01.Entity.T070DpcPlnTrxBDw.GetT070DpcPlnTrxBDwData(svrmgr, addwhere2, "")
@@ -364,7 +364,7 @@ Public Class ShippingLabelPrintForm
                         ' Sorting by code, name, unit price, remark and tax rate puts identical
                         ' items next to each other, so the loop below merges runs of equal keys. A
                         ' blank tax rate sorts as "10".
-                        dtSyukasaki = (From row In dtD070DpcPlnTrxBDw.Rows
+                        sortedDetailRows = (From row In dtD070DpcPlnTrxBDw.Rows
                                        Order By Utility.Core.ReplaceNullValueAsString(row("shohin_cd"), String.Empty),
                                                 Utility.Core.ReplaceNullValueAsString(row("shohin_nm"), String.Empty),
                                                 Utility.Core.ReplaceNullValueAsString(row("shohin_tanka"), String.Empty),
@@ -373,7 +373,7 @@ Public Class ShippingLabelPrintForm
                                        Select row).ToList()
                         dr = Nothing
                         tmp_backup = String.Empty
-                        For Each row As DataRow In dtSyukasaki
+                        For Each row As DataRow In sortedDetailRows
                             cd = String.Empty
                             If Utility.Core.ReplaceNullValueAsString(row("tax_rate_kbn"), "").Trim = "" Then
                                 ' The merge key treats a blank tax rate as "10", so a blank row
@@ -480,7 +480,7 @@ Public Class ShippingLabelPrintForm
             End If
 
             'かごや
-            Me.dataCntLabel.Text = String.Format("{0}件", Decimal.ToInt32(PrintData.Rows.Count).ToString("#,##0"))
+            Me.dataCntLabel.Text = String.Format("{0}件", PrintData.Rows.Count.ToString("#,##0"))
 
         End If
 
@@ -496,8 +496,8 @@ Public Class ShippingLabelPrintForm
             Me.startTsuisekiNoText.Enabled = False
             Me.paperEndCheckBox.Enabled = False
         End If
-        Me.PrintCustomerBarcode.Visible = PlsCheck
-        If PlsCheck Then
+        Me.PrintCustomerBarcode.Visible = printCustomerBarcodeEnabled
+        If printCustomerBarcodeEnabled Then
             Me.PrintCustomerBarcode.Checked = True
         Else
             Me.PrintCustomerBarcode.Checked = False
@@ -520,8 +520,7 @@ Public Class ShippingLabelPrintForm
                 Dim startTsuisekiNo As Decimal = 0
                 ' The start number is validated only for a real print with paying type "2" and
                 ' prePrintCheckBox checked. Preview and the other paying types skip it.
-                Dim nsch As Integer = If(_IsPreview OrElse Not TsuisekiNoPayingType.Equals("2"), 0, 1)
-                If (nsch = 0) OrElse Not CBool(Me.prePrintCheckBox.Value) Then
+                If _IsPreview OrElse Not TsuisekiNoPayingType.Equals("2") OrElse Not CBool(Me.prePrintCheckBox.Value) Then
                 Else
                     ' Length is checked before parsing. Exit Select stops a wrong-length entry
                     ' from also raising the numeric and check-digit messages.
@@ -599,11 +598,11 @@ Public Class ShippingLabelPrintForm
         ' Division by 10 followed by truncation drops the last digit. For example, 12345 becomes
         ' 1234. AddDigit then rebuilds a number from that value and the digit type, and the input
         ' passes only if the result equals it exactly.
-        Dim trancateNo As Decimal = no
-        trancateNo = trancateNo / 10
-        trancateNo = Decimal.Truncate(trancateNo)
-        trancateNo = ItemLabelPrintProcessor.AddDigit(trancateNo, digitType)
-        Return trancateNo = no
+        Dim truncatedNo As Decimal = no
+        truncatedNo = truncatedNo / 10
+        truncatedNo = Decimal.Truncate(truncatedNo)
+        truncatedNo = ItemLabelPrintProcessor.AddDigit(truncatedNo, digitType)
+        Return truncatedNo = no
     End Function
 
     Private Sub print(ByVal isPreview As Boolean)
@@ -809,8 +808,6 @@ Public Class ShippingLabelPrintForm
         ' While this is True, CheckItem skips all tracking-number validation.
         Me._IsPreview = True
         Try
-            _IsPreview = True
-
             If Me.CheckGroup Then
                 Me.print(True)
             End If
@@ -825,7 +822,6 @@ Public Class ShippingLabelPrintForm
         Try
 
             If Me.CheckGroup Then
-                Dim dt As DataTable = Nothing
                 Dim flgPrinter As Boolean = False
 
                 ' With no selection, the printer and tray loaded from the settings in Initialize
@@ -940,10 +936,9 @@ Public Class ShippingLabelPrintForm
                 End If
                 Dim errMsg2 As String = String.Empty
                 If Not svc.SetDaihyoTsuisekiNo(Me.PrintData, errMsg2) Then
-                    Dim f As String = ""
-                    f = Utility.MessageManger.GetMessage("E0742019051", errMsg2)
-                    MessageBox.Show(Utility.MessageManger.GetMessage("E0742019051", errMsg2), "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-                    Throw New Exception(f)
+                    Dim msg As String = Utility.MessageManger.GetMessage("E0742019051", errMsg2)
+                    MessageBox.Show(msg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                    Throw New Exception(msg)
                 End If
                 '止印した行の処理をさせないため
                 svc.m_IfError = IfError
@@ -1039,11 +1034,9 @@ Public Class ShippingLabelPrintForm
     ''' 複数枚指示を保存設定
     ''' </summary>
     Private Sub SaveSettei()
-        Dim str As String = ControlMake()
-
         'SystemCOntextに設定
-        Z01I01V01.Configuration.SystemContext.SysInfo.PrintControl = str
-        ' The relative path resolves against the process's current directory.
+        Z01I01V01.Configuration.SystemContext.SysInfo.PrintControl = ControlMake()
+        ' The relative path resolves against the program's folder.
         Z01I01V01.Configuration.SystemContext.SaveSettings(Z01I01V01.Configuration.SystemContext.SysInfo, "Configuration\Settings.XML")
 
 
@@ -1100,23 +1093,23 @@ Public Class ShippingLabelPrintForm
     End Sub
     Private Sub PrinterNameSelectedChanged(ByVal sender As Object, ByVal e As EventArgs)
         Dim selectRows As DataRow() = PrinterList.Select("printer_nm = '" & Utility.SqlHelper.ConvertSingleQuot(Utility.Core.ReplaceNullValueAsString(Me.cmbPrinterName.SelectedValue, String.Empty)) & "'")
-        Dim printerListSource As New DataTable
-        printerListSource.Columns.Add("tray_cd")
-        printerListSource.Columns.Add("tray_nm")
+        Dim trayListSource As New DataTable
+        trayListSource.Columns.Add("tray_cd")
+        trayListSource.Columns.Add("tray_nm")
 
         For Each pr As DataRow In selectRows
-            Dim dt As DataRow = printerListSource.NewRow
-            dt("tray_cd") = pr("tray_cd")
-            dt("tray_nm") = pr("tray_nm")
-            printerListSource.Rows.Add(dt)
+            Dim newRow As DataRow = trayListSource.NewRow
+            newRow("tray_cd") = pr("tray_cd")
+            newRow("tray_nm") = pr("tray_nm")
+            trayListSource.Rows.Add(newRow)
         Next
-        printerListSource.AcceptChanges()
+        trayListSource.AcceptChanges()
 
-        Me.cmbTrayName.DataSource = printerListSource
+        Me.cmbTrayName.DataSource = trayListSource
         Me.cmbTrayName.DisplayMember = "tray_nm"
         Me.cmbTrayName.ValueMember = "tray_cd"
 
-        If printerListSource.Rows.Count > 0 Then
+        If trayListSource.Rows.Count > 0 Then
             ' Any printer change selects the first tray. Callers that want a specific tray must
             ' set it afterwards.
             Me.cmbTrayName.SelectedIndex = 0

@@ -60,7 +60,7 @@ Public Class StartPositionForm : Inherits Z01I01V01.Forms.BaseSubForm
 
 #Region "イベント処理"
 
-    Private Sub FunctionButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
+    Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
         m_SkipLabels = ReplaceNullValueAsInteger(cmbSkipLabels.SelectedValue, 0)
     End Sub
 #End Region

@@ -129,11 +129,6 @@ Friend Class Constants
     ' 設定キー
     '------------------------------------------------------------
     Public Const SIGSTG_KEY_HOREI = "25"
-    ''' <summary>
-    ''' Setting keys are Public while the codes above are Friend. They run "25" to "30" as
-    ''' two-digit strings, with SAKASAMA_NG before SHITADUMI_NG, the reverse of the handling
-    ''' flags.
-    ''' </summary>
     Public Const SIGSTG_KEY_WAREMONO = "26"
     Public Const SIGSTG_KEY_NAMAMONO = "27"
     Public Const SIGSTG_KEY_BINRUI = "28"

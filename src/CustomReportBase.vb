@@ -47,13 +47,9 @@ Public Class CustomReportBase
         Using fs As New FileStream(_DesignerFilePath, FileMode.Open, FileAccess.Read, FileShare.None)
             ' The file is opened with FileShare.None, so an open handle elsewhere makes
             ' loading fail. A missing file throws from the constructor.
-            Try
-                Using xtr As New XmlTextReader(fs)
-                    Me.LoadLayout(xtr)
-                End Using
-            Finally
-                fs.Close()
-            End Try
+            Using xtr As New XmlTextReader(fs)
+                Me.LoadLayout(xtr)
+            End Using
         End Using
 
         '詳細行イベント追加
@@ -88,7 +84,7 @@ Public Class CustomReportBase
                 ' Tag "0" keeps the layout's text. Otherwise the text of bound TextBox and
                 ' Label controls is cleared, so only data fills them.
                 If Not detailControl.Tag Is Nothing AndAlso _
-                   detailControl.Tag.ToString().ToLower().Equals("0") Then
+                   detailControl.Tag.ToString().Equals("0") Then
                     'DoNothing
                 ElseIf TypeOf (detailControl) Is DataDynamics.ActiveReports.TextBox Then
                     Dim target As DataDynamics.ActiveReports.TextBox = DirectCast(detailControl, DataDynamics.ActiveReports.TextBox)
@@ -226,28 +222,25 @@ Public Class CustomReportBase
     ''' </summary>
     ''' <remarks>指定されたコードの色を返す</remarks>
     Protected Shared Function GetLocalSettingColor(ByVal codeNo As String) As Color
-        Dim retColor As Color = Nothing
-        Dim constant01 As Integer = 0
-        Dim constant02 As Integer = 0
-        Dim constant03 As Integer = 0
-        Dim constant04 As Integer = 0
+        Dim alpha As Integer = 0
+        Dim red As Integer = 0
+        Dim green As Integer = 0
+        Dim blue As Integer = 0
 
 
         ' With no matching row, all four parts stay 0, giving fully transparent black.
         Dim settingRow As DataRow = SettingMaster.FindByPrimaryKey("61", codeNo)
 
         If Not settingRow Is Nothing Then
-            constant01 = GetColorValue(settingRow("CONSTANT01").ToString().Trim())
-            constant02 = GetColorValue(settingRow("CONSTANT02").ToString().Trim())
-            constant03 = GetColorValue(settingRow("CONSTANT03").ToString().Trim())
-            constant04 = GetColorValue(settingRow("CONSTANT04").ToString().Trim())
+            alpha = GetColorValue(settingRow("CONSTANT01").ToString().Trim())
+            red = GetColorValue(settingRow("CONSTANT02").ToString().Trim())
+            green = GetColorValue(settingRow("CONSTANT03").ToString().Trim())
+            blue = GetColorValue(settingRow("CONSTANT04").ToString().Trim())
         End If
 
         ' The arguments are alpha, red, green, blue. For example, 255, 255, 0, 0 gives opaque
         ' red.
-        retColor = Color.FromArgb(constant01, constant02, constant03, constant04)
-
-        Return retColor
+        Return Color.FromArgb(alpha, red, green, blue)
     End Function
 
     Private Shared Function GetColorValue(ByVal value As String) As Integer

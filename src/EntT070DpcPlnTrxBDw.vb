@@ -4,9 +4,6 @@ Imports System.Text
 Imports Byd.Connection
 
 
-''' <summary>
-''' This entity is Public, while the other entities here are Friend.
-''' </summary>
 Public Class EntT070DpcPlnTrxBDw
     Inherits Z01I01V01.Entity.T070DpcPlnTrxBDw
 
@@ -34,8 +31,6 @@ Public Class EntT070DpcPlnTrxBDw
 
         'SQL文発行
         Using Query As PreparedQuery = accessor.CreatePreparedQuery(sql)
-            ' Runs on the accessor passed in by the caller, while GetPrintCnt gets its own
-            ' from DataAccess.GetInstance.
             Try
                 Query.Fill(resultTbl)
             Catch ex As Exception

@@ -87,7 +87,7 @@ Public Class EntT070DpcPlnTrxHer
     End Function
 
     ''' <summary>
-    ''' 取引一覧１を１レコード更新
+    ''' 取引一覧３を１レコード更新
     ''' </summary>
     ''' <param name="accessor"></param>
     ''' <param name="kanriNo">管理No</param>

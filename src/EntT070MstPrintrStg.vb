@@ -17,10 +17,8 @@ Friend Class EntT070MstPrintrStg
 
     Public Shared Function SelectPrinterSettingData(ByVal comPrintNo As String, _
                                                                ByVal comPrintEdaNo As String) As DataTable
-        Dim result As DataTable
         Dim sql As String = SelectPrinterSettingDataSql(comPrintNo, comPrintEdaNo)
-        result = FillData(sql, comPrintEdaNo)
-        Return result
+        Return FillData(sql, comPrintEdaNo)
     End Function
 
     ''' <summary>

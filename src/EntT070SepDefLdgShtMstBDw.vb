@@ -29,10 +29,8 @@ Friend Class EntT070SepDefLdgShtMstBDw
     ''' <remarks></remarks>
     Public Shared Function SelectReportDefineDetailData(ByVal comPrintNo As String, _
                                                         ByVal comPrintEdaNo As String) As DataTable
-        Dim result As DataTable
         Dim sql As String = SelectReportDefineDetailDataSql(comPrintNo, comPrintEdaNo)
-        result = FillData(sql)
-        Return result
+        Return FillData(sql)
     End Function
 
     ''' <summary>

@@ -151,20 +151,20 @@ Public Class EntT070TsuisekiNo
     ''' return the column unchanged.
     ''' </summary>
     Private Shared Function nvlFunction(ByVal value As String, ByVal replaceValue As String) As String
-        Dim function_name As String = String.Empty
+        Dim expression As String = String.Empty
         Select Case Z01I01V01.Configuration.SystemContext.SysInfo.SQLType
             Case 0
-                function_name = String.Format("iif(isnull({0}) or trim({0}) = '', {1}, {0})", value, replaceValue)
+                expression = String.Format("iif(isnull({0}) or trim({0}) = '', {1}, {0})", value, replaceValue)
             Case 1
-                function_name = String.Format("isnull({0}, {1})", value, replaceValue)
+                expression = String.Format("isnull({0}, {1})", value, replaceValue)
             Case Else
                 If value Is Nothing Then
-                    function_name = "null"
+                    expression = "null"
                 Else
-                    function_name = value.ToString
+                    expression = value
                 End If
         End Select
-        Return function_name
+        Return expression
     End Function
 
 End Class

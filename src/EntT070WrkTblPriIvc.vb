@@ -339,9 +339,9 @@ Friend Class EntT070WrkTblPriIvc
         sql.Append(", " & SqlHelper.GetSqlCharForString(hDr("todoke_kokyakukana2_kn").ToString))
         sql.Append(", null")
 
-        Dim com_member_id As String = Core.ReplaceNullValueAsString(hDr("todoke_kyokudome_kbn"), String.Empty)
+        Dim todokeKyokudomeKbn As String = Core.ReplaceNullValueAsString(hDr("todoke_kyokudome_kbn"), String.Empty)
         '届け局留めで届け先が●留●で始まる場合はカットする
-        If (com_member_id.Equals("1")) Then
+        If (todokeKyokudomeKbn.Equals("1")) Then
             Dim todokeStr As New LpcStringBuilder(Encoding.Unicode)
             todokeStr.Append("●")
             todokeStr.Append(Core.ReplaceNullValueAsString(hDr("todoke_kyokudome_shiten_nm"), String.Empty))
@@ -382,7 +382,7 @@ Friend Class EntT070WrkTblPriIvc
         sql.Append(", " & SqlHelper.GetSqlCharForString(hDr("todoke_kokyaku_tel").ToString))
         '受取人IDを届け局留め区分が”1”の場合は届け局の局IDで、
         'それ以外は届け先郵便番号で印字する。
-        If (com_member_id.Equals("1")) Then
+        If (todokeKyokudomeKbn.Equals("1")) Then
             sql.Append(", " & SqlHelper.GetSqlCharForString(hDr("todoke_kyokudome_zip").ToString))
         Else
             sql.Append(", " & SqlHelper.GetSqlCharForString(hDr("todoke_kokyaku_zip").ToString))
@@ -483,7 +483,7 @@ Friend Class EntT070WrkTblPriIvc
                 stBnkKouzaNum = stBank.PadRight(13).Substring(6, 7).Trim
                 '残りを半角スペースで左埋め
                 If Not (dSokin_Tsuka = "7") Or _
-                   Not (stBank.PadRight(14).Substring(6, 8).Trim.Length = "7") Then
+                   Not (stBank.PadRight(14).Substring(6, 8).Trim.Length = 7) Then
                     ' The number is left-padded with spaces to 8 in every case except when
                     ' both conditions hold: CONSTANT03 is "7" and the eight characters from
                     ' position 6 trim to exactly seven. With the example above and any other
@@ -513,7 +513,7 @@ Friend Class EntT070WrkTblPriIvc
                 stBnkKouzaNum = stBank.PadRight(14).Substring(6, 8).Trim
                 '残りを半角スペースで左埋め
                 If Not (dSokin_Tsuka = "7") Or _
-                   Not (stBank.PadRight(14).Substring(6, 8).Trim.Length = "7") Then
+                   Not (stBank.PadRight(14).Substring(6, 8).Trim.Length = 7) Then
                     stBnkKouzaNum = stBnkKouzaNum.PadLeft(8)
                 End If
 
@@ -566,7 +566,7 @@ Friend Class EntT070WrkTblPriIvc
                 stBnkKouzaNum = stBank.PadRight(13).Substring(6, 7).Trim
                 '残りを半角スペースで左埋め
                 If Not (dSokin_Tsuka = "7") Or _
-                   Not (stBank.PadRight(14).Substring(6, 8).Trim.Length = "7") Then
+                   Not (stBank.PadRight(14).Substring(6, 8).Trim.Length = 7) Then
                     stBnkKouzaNum = stBnkKouzaNum.PadLeft(8)
                 End If
 
@@ -587,7 +587,7 @@ Friend Class EntT070WrkTblPriIvc
                 stBnkKouzaNum = stBank.PadRight(14).Substring(6, 8).Trim
                 '残りを半角スペースで左埋め
                 If Not (dSokin_Tsuka = "7") Or _
-                   Not (stBank.PadRight(14).Substring(6, 8).Trim.Length = "7") Then
+                   Not (stBank.PadRight(14).Substring(6, 8).Trim.Length = 7) Then
                     stBnkKouzaNum = stBnkKouzaNum.PadLeft(8)
                 End If
 
@@ -641,7 +641,7 @@ Friend Class EntT070WrkTblPriIvc
         sql.Append(", null")
         ' haitatsuten_nm uses the shiten name when the flag is "1", matching the "●…留●"
         ' address prefix. Otherwise it uses the container's HaitatsutenName.
-        If com_member_id.Equals("1") Then
+        If todokeKyokudomeKbn.Equals("1") Then
             sql.Append(", " & SqlHelper.GetSqlCharForString(hDr("todoke_kyokudome_shiten_nm").ToString))    '局名
         Else
             sql.Append(", " & SqlHelper.GetSqlCharForString(container.HaitatsutenName))    '局名
@@ -778,7 +778,7 @@ Friend Class EntT070WrkTblPriIvc
         sql.Append(", null")
         sql.Append(", null")
         Dim tsuisekino As String = String.Empty
-        Dim strBarcodeDataID As String = String.Empty
+        Dim barcodeText As String = String.Empty
         '追跡№が設定されている場合に設定する
         tsuisekino = hDr("tsuiseki_no").ToString.Trim
         ' The tracking number's trimmed length overrides the letters chosen from yubin_sbt: 12
@@ -794,10 +794,10 @@ Friend Class EntT070WrkTblPriIvc
                     m_BarcodeDataID = "C"
                     m_BarcodeCheckDegit = "C"
             End Select
-            strBarcodeDataID = String.Format("{0}{1}{2}", m_BarcodeDataID, tsuisekino.Trim, m_BarcodeCheckDegit)
+            barcodeText = String.Format("{0}{1}{2}", m_BarcodeDataID, tsuisekino.Trim, m_BarcodeCheckDegit)
         End If
         ' tracking_no_barcode gets the wrapped value. trans_member_id, next, is null.
-        sql.Append(", " & SqlHelper.GetSqlCharForString(strBarcodeDataID))
+        sql.Append(", " & SqlHelper.GetSqlCharForString(barcodeText))
         sql.Append(", null")
         ' tyakubarai_kbn takes motochaku_sbt.
         sql.Append(", " & SqlHelper.GetSqlCharForString(hDr("motochaku_sbt").ToString))
@@ -837,7 +837,7 @@ Friend Class EntT070WrkTblPriIvc
         sql.Append(", " & SqlHelper.GetSqlCharForString(hDr("haitatsushitei_sbt")))
         ' fukuro_tracking_no is stored as given. Its barcode form follows.
         sql.Append(", " & SqlHelper.GetSqlCharForString(container.FukuroTsuisekiNo))
-        strBarcodeDataID = String.Empty
+        barcodeText = String.Empty
         ' The letters are not reset before this block. A bag number that is neither 11 nor 12
         ' characters long reuses whatever the tracking number block or the yubin_sbt check
         ' left in m_BarcodeDataID. Unlike the tracking barcode, the bag number is put between
@@ -852,9 +852,9 @@ Friend Class EntT070WrkTblPriIvc
                     m_BarcodeDataID = "C"
                     m_BarcodeCheckDegit = "C"
             End Select
-            strBarcodeDataID = String.Format("{0}{1}{2}", m_BarcodeDataID, container.FukuroTsuisekiNo, m_BarcodeCheckDegit)
+            barcodeText = String.Format("{0}{1}{2}", m_BarcodeDataID, container.FukuroTsuisekiNo, m_BarcodeCheckDegit)
         End If
-        sql.Append(", " & SqlHelper.GetSqlCharForString(strBarcodeDataID))
+        sql.Append(", " & SqlHelper.GetSqlCharForString(barcodeText))
         sql.Append(", " & SqlHelper.GetSqlCharForString(container.LabelPrintShohinCode))
         sql.Append(", " & SqlHelper.GetSqlCharForString(hDr("todoke_kyokudome_kbn")))
         sql.Append(", " & SqlHelper.GetSqlCharForString(hDr("todoke_kyokudome_shiten_nm")))
@@ -946,14 +946,14 @@ Friend Class EntT070WrkTblPriIvc
     Private Overloads Shared Function Insert2PrintWorkPreviewSql(ByVal tmpMachineID As String, ByVal comPrintNo As String, ByVal comPrintEdaNo As String) As String
 
         '********************************************
-        'イメージID取得
+        '帳票種別名取得
         '********************************************
-        Dim strImageID As String = ""
+        Dim reportTypeNm As String = ""
         ' report_type_nm for the copies comes from the ledger master row for comPrintNo. When
         ' no row exists, an empty string is stored.
         Dim objDtLdg As DataTable = Entity.DefaultLedgerSheetMaster.FindByPrimaryKey(comPrintNo)
         If objDtLdg.Rows.Count > 0 Then
-            strImageID = Core.ReplaceNullValueAsString(objDtLdg.Rows.Item(0)("report_type_nm"), String.Empty)
+            reportTypeNm = Core.ReplaceNullValueAsString(objDtLdg.Rows.Item(0)("report_type_nm"), String.Empty)
         End If
 
         ' SQL部品構築
@@ -1395,7 +1395,7 @@ Friend Class EntT070WrkTblPriIvc
         sql.Append(", " & SqlHelper.GetSqlCharForString(SystemContext.ComPcID))
         sql.Append(", " & SqlHelper.GetSqlCharForString(SystemContext.LoginGroupID))
         sql.Append(", " & SqlHelper.GetSqlCharForString(SystemContext.LoginUserID))
-        sql.Append(", " & SqlHelper.GetSqlCharForString(strImageID))
+        sql.Append(", " & SqlHelper.GetSqlCharForString(reportTypeNm))
         sql.Append(", wrk.kanyusha_kn1")
         sql.Append(", wrk.kanyusha_kn2")
         sql.Append(", wrk.sokin_kbn")
@@ -1437,9 +1437,7 @@ Friend Class EntT070WrkTblPriIvc
     Public Shared Function SelectPrintKeyData() As DataTable
 
         Dim sql As String = SelectPrintKeyDataSql()
-        Dim table As DataTable = FillData(sql)
-
-        Return table
+        Return FillData(sql)
     End Function
 
     ''' <summary>
@@ -1486,9 +1484,7 @@ Friend Class EntT070WrkTblPriIvc
     Public Shared Function SelectPrintData(ByVal kanriNo As String, ByVal shuyakuNo As String) As DataTable
 
         Dim sql As String = SelectPrintDataSql(kanriNo, shuyakuNo)
-        Dim table As DataTable = FillData(sql)
-
-        Return table
+        Return FillData(sql)
     End Function
 
     ''' <summary>
@@ -1736,12 +1732,10 @@ Friend Class EntT070WrkTblPriIvc
     ''' </summary>
     ''' <returns>帳票テーブルOR印刷制御テーブル</returns>
     ''' <remarks></remarks>
-    Public Shared Function SelectPrintData(ByVal lMinSeq As Int32, ByVal iMaxSeq As Int32) As DataTable
+    Public Shared Function SelectPrintData(ByVal minSeqNo As Int32, ByVal maxSeqNo As Int32) As DataTable
 
-        Dim sql As String = SelectPrintDataSql(lMinSeq, iMaxSeq)
-        Dim table As DataTable = FillData(sql)
-
-        Return table
+        Dim sql As String = SelectPrintDataSql(minSeqNo, maxSeqNo)
+        Return FillData(sql)
     End Function
 
     ''' <summary>
@@ -1749,15 +1743,15 @@ Friend Class EntT070WrkTblPriIvc
     ''' </summary>
     ''' <returns>SQL文字列</returns>
     ''' <remarks></remarks>
-    Private Overloads Shared Function SelectPrintDataSql(ByVal lMinSeq As Int32, ByVal iMaxSeq As Int32) As String
+    Private Overloads Shared Function SelectPrintDataSql(ByVal minSeqNo As Int32, ByVal maxSeqNo As Int32) As String
 
         ' SQL部品構築
         Dim sql As New StringBuilder
         sql.Append("select * from T070WrkTblPriIvc ")
         sql.Append(" where machine_id = " & SqlHelper.GetSqlCharForString(SystemContext.MachineId))
         ' Both bounds are inclusive, and only this machine's rows are returned.
-        sql.Append(" and seq_no >=" & lMinSeq.ToString)
-        sql.Append(" and seq_no <=" & iMaxSeq.ToString)
+        sql.Append(" and seq_no >=" & minSeqNo.ToString)
+        sql.Append(" and seq_no <=" & maxSeqNo.ToString)
         sql.Append(" order by ")
         sql.Append(" seq_no")
         Return sql.ToString
@@ -1771,9 +1765,7 @@ Friend Class EntT070WrkTblPriIvc
     Public Shared Function SelectIttaiPrintData(sWhere As String) As DataTable
 
         Dim sql As String = SelectIttaiPrintDataSql(sWhere)
-        Dim table As DataTable = FillData(sql)
-
-        Return table
+        Return FillData(sql)
     End Function
 
     ''' <summary>

@@ -60,11 +60,11 @@ Public Class FilePathUtility
 
         Dim ans As Boolean = False
         '実際のファイルパスを取得する
-        Dim dirPath As String = FilePathUtility.GetCustomizeDesignFileName(comMemberID, LoginGroupID, LoginUserID, okurijyoName, editKbn, type)
+        Dim filePath As String = FilePathUtility.GetCustomizeDesignFileName(comMemberID, LoginGroupID, LoginUserID, okurijyoName, editKbn, type)
 
         Try
             'ファイルの存在チェック
-            ans = File.Exists(dirPath)
+            ans = File.Exists(filePath)
 
         Catch ex As Exception
             Return False

@@ -103,7 +103,7 @@ Public Class ReportPrinterSetting
         Dim dt As DataTable = EntT070MstPrintrStg.SelectPrinterSettingData(comPrintNo, comPrintEdaNo)
 
         ' Only the first row is read, even if several rows match.
-        If (Not (dt) Is Nothing) AndAlso (0 < dt.Rows.Count) Then
+        If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
 
             'プリンタ名
             printerName = dt.Rows(0)("printer_nm").ToString()

@@ -20,8 +20,8 @@ Public Class SecurityMarkReport1
     Private securityLabel01 As New DataDynamics.ActiveReports.Label
     Private securityLabel02 As New DataDynamics.ActiveReports.Label
     Private securityLabel03 As New DataDynamics.ActiveReports.Label
-    Private whitespace01 As New DataDynamics.ActiveReports.Shape
-    Private whitespace02 As New DataDynamics.ActiveReports.Shape
+    Private whiteShape01 As New DataDynamics.ActiveReports.Shape
+    Private whiteShape02 As New DataDynamics.ActiveReports.Shape
 
     ''' <summary>
     ''' 通常使用するコンストラクタ
@@ -64,18 +64,18 @@ Public Class SecurityMarkReport1
 
         '白色図形追加
         '１列目客番押さえ
-        whitespace01.LineStyle = DataDynamics.ActiveReports.LineStyle.Transparent
-        whitespace01.BackColor = Drawing.Color.White
+        whiteShape01.LineStyle = DataDynamics.ActiveReports.LineStyle.Transparent
+        whiteShape01.BackColor = Drawing.Color.White
         ' Column one's box spans 0.45 to 10.45 cm across and 12.131 to 15.182 cm down. Column
         ' two's spans 10.85 to 20.85 cm and 12.065 to 15.399 cm, leaving a 0.4 cm gap between
         ' them.
-        whitespace01.Location = New Drawing.PointF(CmToInch(0.45), CmToInch(12.131))
-        whitespace01.Size = New System.Drawing.SizeF(CmToInch(10.0), CmToInch(3.051))
+        whiteShape01.Location = New Drawing.PointF(CmToInch(0.45), CmToInch(12.131))
+        whiteShape01.Size = New System.Drawing.SizeF(CmToInch(10.0), CmToInch(3.051))
         '２列目客番押さえ
-        whitespace02.LineStyle = DataDynamics.ActiveReports.LineStyle.Transparent
-        whitespace02.BackColor = Drawing.Color.White
-        whitespace02.Location = New Drawing.PointF(CmToInch(10.85), CmToInch(12.065))
-        whitespace02.Size = New System.Drawing.SizeF(CmToInch(10.0), CmToInch(3.334))
+        whiteShape02.LineStyle = DataDynamics.ActiveReports.LineStyle.Transparent
+        whiteShape02.BackColor = Drawing.Color.White
+        whiteShape02.Location = New Drawing.PointF(CmToInch(10.85), CmToInch(12.065))
+        whiteShape02.Size = New System.Drawing.SizeF(CmToInch(10.0), CmToInch(3.334))
 
         For Each dt As DataDynamics.ActiveReports.Detail In GetDetails()
             AddHandler dt.BeforePrint, AddressOf DetailBeforePrintAction
@@ -94,8 +94,8 @@ Public Class SecurityMarkReport1
             dt.Controls.Add(Me.securityLabel01)
             dt.Controls.Add(Me.securityLabel02)
             dt.Controls.Add(Me.securityLabel03)
-            dt.Controls.Add(Me.whitespace01)
-            dt.Controls.Add(Me.whitespace02)
+            dt.Controls.Add(Me.whiteShape01)
+            dt.Controls.Add(Me.whiteShape02)
 
             '背面に移動
             Me.securityLabel01.SendToBack()
@@ -104,10 +104,10 @@ Public Class SecurityMarkReport1
             Me.securityLabel03.SendToBack()
 
             '手入力項目より前面に移動
-            whitespace01.BringToFront()
+            whiteShape01.BringToFront()
             ' Brought forward after the labels move back, so the boxes sit above the hand-entry
             ' items.
-            whitespace02.BringToFront()
+            whiteShape02.BringToFront()
         Next
 
         '画像は背景にする。
@@ -145,8 +145,8 @@ Public Class SecurityMarkReport1
         End If
 
         '手入力欄があるため、白色背面は常に消す
-        Me.whitespace01.Visible = False
+        Me.whiteShape01.Visible = False
         ' Both boxes are hidden for every record, whatever the flag.
-        Me.whitespace02.Visible = False
+        Me.whiteShape02.Visible = False
     End Sub
 End Class

@@ -12,9 +12,7 @@ Public Class TsuisekiNoInfo
     ''' </summary>
     Sub New()
         Me.TsuisekiNoFormat = String.Empty
-        ' TsuisekiNoLength is a String, so this Integer zero is converted implicitly and the
-        ' property starts as the text "0", not as an empty string.
-        Me.TsuisekiNoLength = 0
+        Me.TsuisekiNoLength = "0"
         Me.StartTsuisekiNo = String.Empty
         Me.EndTsuisekiNo = String.Empty
         Me.NewStartTsuisekiNo = String.Empty

@@ -1,7 +1,7 @@
 Imports jp.pelrora.LabelPrintClient.DpcPlanTransaction
 Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
 
-''' <summary>The framework's forms as the program uses them (run under Xvfb).</summary>
+''' <summary>The program's start-position and test-print forms (run under Xvfb).</summary>
 Public Class FormsTests
 
     <Fact>

@@ -11,10 +11,10 @@ Public MustInherit Class FreshDatabase
 
     Protected Sub New()
         SystemContext.Initialize()
-        Dim name As String = Path.Combine(Path.GetTempPath(), "test-" & Guid.NewGuid().ToString("N"))
-        Spool = name & "-spool"
-        SystemContext.SysInfo.DatabaseFile = name & ".db"
-        SystemContext.SysInfo.CenterStore = name & "-center.db"
+        Dim basePath As String = Path.Combine(Path.GetTempPath(), "test-" & Guid.NewGuid().ToString("N"))
+        Spool = basePath & "-spool"
+        SystemContext.SysInfo.DatabaseFile = basePath & ".db"
+        SystemContext.SysInfo.CenterStore = basePath & "-center.db"
         SystemContext.SysInfo.SpoolFolder = Spool
         SystemContext.ComMemberID = "M0001"
         SystemContext.LoginGroupID = "G01"

@@ -38,7 +38,7 @@ Public Class JobsTests
     End Function
 
     ''' <summary>The form's control of that name (late bound).</summary>
-    Private Shared Function C(form As Form, name As String) As Object
+    Private Shared Function ControlNamed(form As Form, name As String) As Object
         Return form.Controls.Find(name, True)(0)
     End Function
 
@@ -68,7 +68,7 @@ Public Class JobsTests
     Private Shared Function Printed(code As String, Optional reprint As Boolean = False, Optional setUp As Action(Of ShippingLabelPrintForm) = Nothing) As List(Of String)
         Using form = Dialog(code, reprint), driver As New DialogDriver
             If setUp IsNot Nothing Then setUp(form)
-            C(form, "printCommand").PerformClick()
+            ControlNamed(form, "printCommand").PerformClick()
             Return driver.Messages
         End Using
     End Function
@@ -76,16 +76,16 @@ Public Class JobsTests
     <Fact>
     Public Sub StartAndTestPrint_PreviewsThisMachinesWorkRows()
         Using form = Dialog("1100001"), driver As New DialogDriver
-            Viewed(Sub() C(form, "previewCommand").PerformClick())
+            Viewed(Sub() ControlNamed(form, "previewCommand").PerformClick())
         End Using
         SystemContext.ComMemberID = String.Empty
         Using form As New PrintTestForm, driver As New DialogDriver
             form.Show()
-            C(form, "ComMemberIDText").Text = "M0001"
-            C(form, "PCIDText").Text = "01"
-            C(form, "LoginGroupIDText").Text = "G01"
-            C(form, "LoginUserIDText").Text = "U0001"
-            Assert.Equal(1, Viewed(Sub() C(form, "TestDataCreateCommand").PerformClick()))
+            ControlNamed(form, "ComMemberIDText").Text = "M0001"
+            ControlNamed(form, "PCIDText").Text = "01"
+            ControlNamed(form, "LoginGroupIDText").Text = "G01"
+            ControlNamed(form, "LoginUserIDText").Text = "U0001"
+            Assert.Equal(1, Viewed(Sub() ControlNamed(form, "TestDataCreateCommand").PerformClick()))
             Assert.Equal("M0001", SystemContext.ComMemberID)
         End Using
     End Sub
@@ -93,10 +93,10 @@ Public Class JobsTests
     <Fact>
     Public Sub OpenDialog_ShowsNameCountsAndDefaultPrinter_AndCancelCloses()
         Using form = Dialog("1100001")
-            Assert.Equal({"1100001", "1枚", "4件"}, {C(form, "printNameLabel").Text, C(form, "printCntLabel").Text, C(form, "dataCntLabel").Text})
-            Assert.Equal({"LabelPrinter1", "Tray1"}, {C(form, "cmbPrinterName").Text, C(form, "cmbTrayName").Text})
-            Assert.True(C(form, "PosSelectCommand").Visible)
-            C(form, "exitCommand").PerformClick()
+            Assert.Equal({"1100001", "1枚", "4件"}, {ControlNamed(form, "printNameLabel").Text, ControlNamed(form, "printCntLabel").Text, ControlNamed(form, "dataCntLabel").Text})
+            Assert.Equal({"LabelPrinter1", "Tray1"}, {ControlNamed(form, "cmbPrinterName").Text, ControlNamed(form, "cmbTrayName").Text})
+            Assert.True(ControlNamed(form, "PosSelectCommand").Visible)
+            ControlNamed(form, "exitCommand").PerformClick()
             Assert.True(form.IsDisposed OrElse Not form.Visible)
         End Using
     End Sub
@@ -105,14 +105,14 @@ Public Class JobsTests
     Public Sub OpenDialog_ForAReportWithoutLabelConfig_ShowsItsCounts()
         Execute("delete from T070PrtLblCnfMst")
         Using form = Dialog("1100001")
-            Assert.Equal({"1枚", "4件"}, {C(form, "printCntLabel").Text, C(form, "dataCntLabel").Text})
+            Assert.Equal({"1枚", "4件"}, {ControlNamed(form, "printCntLabel").Text, ControlNamed(form, "dataCntLabel").Text})
         End Using
     End Sub
 
     <Fact>
     Public Sub Preview_ShowsTheLabels_WithoutNumbersOrPrintingOrTouchingThePlanRows()
         Using form = Dialog("1100001"), driver As New DialogDriver
-            Assert.Equal(1, Viewed(Sub() C(form, "previewCommand").PerformClick()))
+            Assert.Equal(1, Viewed(Sub() ControlNamed(form, "previewCommand").PerformClick()))
         End Using
         Assert.Equal(4, Column("select tracking_no from T070WrkTblPriIvc where machine_id = 'MACHINE01'").Count(Function(n) n = "XXXXXXXXXXXX"))
         Assert.All(Numbers(), Sub(n) Assert.Equal("", n))
@@ -149,10 +149,10 @@ Public Class JobsTests
         HandNumbered()
         Printed("1100001", setUp:=
             Sub(f)
-                C(f, "startTsuisekiNoText").Text = "100000000505"
-                C(f, "paperEndCheckBox").Checked = endNo <> ""
-                C(f, "endTsuisekiNoText").Text = endNo
-                C(f, "newStartTsuisekiNoText").Text = newStart
+                ControlNamed(f, "startTsuisekiNoText").Text = "100000000505"
+                ControlNamed(f, "paperEndCheckBox").Checked = endNo <> ""
+                ControlNamed(f, "endTsuisekiNoText").Text = endNo
+                ControlNamed(f, "newStartTsuisekiNoText").Text = newStart
             End Sub)
         Assert.Equal({"100000000505", "100000000516", third, fourth}, Numbers())
         Assert.Single(Pages())
@@ -163,7 +163,7 @@ Public Class JobsTests
     <InlineData("10000000050", "開始お問い合わせ番号は12文字入力してください。")>
     Public Sub Print_HandEnteredNumber_IsRefused_WhenItsCheckDigitOrLengthIsWrong(start As String, message As String)
         HandNumbered()
-        Assert.Equal({message}, Printed("1100001", setUp:=Sub(f) C(f, "startTsuisekiNoText").Text = start))
+        Assert.Equal({message}, Printed("1100001", setUp:=Sub(f) ControlNamed(f, "startTsuisekiNoText").Text = start))
         Assert.Empty(Pages())
     End Sub
 
@@ -176,8 +176,8 @@ Public Class JobsTests
                         p.cmbSkipLabels.SelectedIndex = 2
                         p.cmdOk.PerformClick()
                     End Sub)
-                C(f, "PosSelectCommand").PerformClick()
-                Assert.Equal("2枚", C(f, "printCntLabel").Text)
+                ControlNamed(f, "PosSelectCommand").PerformClick()
+                Assert.Equal("2枚", ControlNamed(f, "printCntLabel").Text)
             End Sub)
         Assert.Equal(2, Pages().Length)
         Assert.Equal(4, Numbers().Count(Function(n) n <> ""))
@@ -190,17 +190,17 @@ Public Class JobsTests
         Dim before = Numbers()
         Printed("1100001", True,
             Sub(f)
-                Assert.True(C(f, "SaiInziPanel").Visible)
-                C(f, "HukusuMaisuTxt").Text = "2"
-                C(f, "TodokeChk").Checked = True
-                C(f, "KibouChk").Checked = True
+                Assert.True(ControlNamed(f, "SaiInziPanel").Visible)
+                ControlNamed(f, "HukusuMaisuTxt").Text = "2"
+                ControlNamed(f, "TodokeChk").Checked = True
+                ControlNamed(f, "KibouChk").Checked = True
             End Sub)
         Assert.Equal(3, Pages().Length)
         Assert.Equal(before, Numbers())
         Assert.Contains("<PrintControl>100001</PrintControl>", File.ReadAllText(SystemContext.GetPath(SystemContext.SettingsPath)))
         SystemContext.Initialize()
         Using form = Dialog("1100001", True)
-            Assert.Equal({True, False, True}, {C(form, "TodokeChk").Checked, C(form, "IraiChk").Checked, C(form, "KibouChk").Checked})
+            Assert.Equal({True, False, True}, {ControlNamed(form, "TodokeChk").Checked, ControlNamed(form, "IraiChk").Checked, ControlNamed(form, "KibouChk").Checked})
         End Using
     End Sub
 
@@ -210,7 +210,7 @@ Public Class JobsTests
     Public Sub Reprint_RefusesACopyCountOutOfRange(count As String)
         Printed("1100001")
         HandNumbered("0")
-        Dim messages = Printed("1100001", True, Sub(f) C(f, "HukusuMaisuTxt").Text = count)
+        Dim messages = Printed("1100001", True, Sub(f) ControlNamed(f, "HukusuMaisuTxt").Text = count)
         Assert.Equal({"複数枚指示は500以下の数で入力してください。"}, messages)
         Assert.Single(Pages())
     End Sub
@@ -219,13 +219,13 @@ Public Class JobsTests
     Public Sub PrinterChange_PrintsToTheChosenPrinter_AndUncheckingRestoresTheDefault()
         Printed("1100001", setUp:=
             Sub(f)
-                C(f, "chkChangePrintEnabled").Checked = True
-                C(f, "cmbPrinterName").SelectedValue = "LabelPrinter1"
-                C(f, "cmbTrayName").SelectedValue = "1"
-                C(f, "chkChangePrintEnabled").Checked = False
-                Assert.Equal("Tray1", C(f, "cmbTrayName").Text)
-                C(f, "chkChangePrintEnabled").Checked = True
-                C(f, "cmbPrinterName").SelectedValue = "LabelPrinter2"
+                ControlNamed(f, "chkChangePrintEnabled").Checked = True
+                ControlNamed(f, "cmbPrinterName").SelectedValue = "LabelPrinter1"
+                ControlNamed(f, "cmbTrayName").SelectedValue = "1"
+                ControlNamed(f, "chkChangePrintEnabled").Checked = False
+                Assert.Equal("Tray1", ControlNamed(f, "cmbTrayName").Text)
+                ControlNamed(f, "chkChangePrintEnabled").Checked = True
+                ControlNamed(f, "cmbPrinterName").SelectedValue = "LabelPrinter2"
             End Sub)
         Assert.Equal({"LabelPrinter2/Tray1/page-0001.png"}, Pages())
     End Sub
@@ -233,7 +233,7 @@ Public Class JobsTests
     <Fact>
     Public Sub Print_WithNoPrinterChosen_IsRefused()
         Execute("delete from T070MstPrintrStg")
-        Assert.Equal({"プリンタが設定されていません。プリンタを選択してください。"}, Printed("1100001", setUp:=Sub(f) C(f, "cmbPrinterName").SelectedIndex = -1))
+        Assert.Equal({"プリンタが設定されていません。プリンタを選択してください。"}, Printed("1100001", setUp:=Sub(f) ControlNamed(f, "cmbPrinterName").SelectedIndex = -1))
         Assert.Empty(Pages())
     End Sub
 
@@ -262,7 +262,7 @@ Public Class JobsTests
     <Fact>
     Public Sub TestPrint_CopiesTheOtherMachinesWorkRowsUnderTheReportCode_AndPreviewsThem()
         Using form = Dialog("1100001"), driver As New DialogDriver
-            Viewed(Sub() C(form, "previewCommand").PerformClick())
+            Viewed(Sub() ControlNamed(form, "previewCommand").PerformClick())
         End Using
         Execute("update T070WrkTblPriIvc set machine_id = 'MACHINE02'")
         Assert.Equal(3, Viewed(Sub() Call New LabelPrintService(DataAccess.GetInstance()).TestPrint("MACHINE02", "1100570", "0")))
@@ -298,7 +298,7 @@ Public Class JobsTests
         End If
         Execute("update T070DpcPlnTrxHer_1 set print_no = '" & code & "' where kanri_no = 'P00000000101'")
         Using form = Dialog(code), driver As New DialogDriver
-            Assert.NotEqual(0, Viewed(Sub() C(form, "previewCommand").PerformClick()))
+            Assert.NotEqual(0, Viewed(Sub() ControlNamed(form, "previewCommand").PerformClick()))
         End Using
     End Sub
 
@@ -321,7 +321,7 @@ Public Class JobsTests
         Execute("update T070DpcPlnTrxHer_1 set saki_com_member_id = 'M0001'")
         Execute("update T070DpcPlnTrxHer_3 set saki_renkeisoshin_ymd = '2024/05/01 09:00:00'")
         Using form = Dialog("1100001"), driver As New DialogDriver(answerNo:=True)
-            C(form, "printCommand").PerformClick()
+            ControlNamed(form, "printCommand").PerformClick()
         End Using
         Assert.Equal(4, Column("select saki_renkeisoshin_ymd from T070DpcPlnTrxHer_3 where saki_renkeisoshin_ymd is not null and kanri_no like 'P0000000000%'").Length)
         Assert.Empty(Pages())
@@ -334,7 +334,7 @@ Public Class JobsTests
         Execute("update T070DpcPlnTrxHer_1 set print_no = '1100521' where kanri_no = 'P00000000101'")
         Dim texts As New Dictionary(Of String, String)
         Using form = Dialog("1100521"), driver As New DialogDriver
-            C(form, "OcrCopyTest").Checked = checked
+            ControlNamed(form, "OcrCopyTest").Checked = checked
             DialogDriver.WhenShown(Of PrintPreviewForm)(
                 Sub(viewer)
                     Dim pages = DirectCast(GetType(PrintPreviewForm).GetField("_pages", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(viewer), IEnumerable(Of DataDynamics.ActiveReports.Document.Page))
@@ -343,7 +343,7 @@ Public Class JobsTests
                     Next
                     viewer.Close()
                 End Sub)
-            C(form, "previewCommand").PerformClick()
+            ControlNamed(form, "previewCommand").PerformClick()
         End Using
         Assert.Equal({customerCd, ocr1}, {texts("txtOkyakusamaCd"), texts("txtOcrCd1")})
     End Sub

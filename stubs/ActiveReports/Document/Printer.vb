@@ -1,5 +1,5 @@
 ' Stands in for DataDynamics.ActiveReports.Document.Printer (outside framework): the printer a document goes
-' to. The printers are a device, so printing writes each page (Copies times over) as a PNG into
+' to. There is no printer device here, so printing writes each page (Copies times over) as a PNG into
 ' <SpoolFolder>/<printer>/<tray>/page-NNNN.png, numbering on from the files already there.
 Imports System.Drawing.Imaging
 Imports System.IO

@@ -31,7 +31,7 @@ Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
             End Get
         End Property
 
-        ''' <summary>A path of the settings, relative to the program's folder.</summary>
+        ''' <summary>The full path of a path given relative to the program's folder.</summary>
         Public Shared Function GetPath(relativePath As String) As String
             Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, relativePath.Replace("\"c, Path.DirectorySeparatorChar))
         End Function

@@ -11,7 +11,7 @@ Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Utility
         ''' '', when the user has none): its name and code, and the posting office's name in the last
         ''' argument. False when none is set.
         ''' </summary>
-        Public Shared Function SelectDefaultUketsuketenName(comMemberId As String, comPcId As String, loginUserId As String, lngUserId As String, ByRef uketsuketenName As String, ByRef uketsuketenCode As String, ByRef syukasakiCode As String) As Boolean
+        Public Shared Function SelectDefaultUketsuketenName(comMemberId As String, comPcId As String, loginUserId As String, lngUserId As String, ByRef uketsuketenName As String, ByRef uketsuketenCode As String, ByRef sashidashiKyokuName As String) As Boolean
             Dim rows As DataTable = Query("select s.uketsuke_kyoku_cd, u.kyoku_nm as uketsuke_kyoku_nm, p.kyoku_nm as sashidashi_kyoku_nm" &
                 " from (T070UketsuketenStg s left join T070YubinKyokuMst u on u.kyoku_cd = s.uketsuke_kyoku_cd)" &
                 " left join T070YubinKyokuMst p on p.kyoku_cd = s.sashidashi_kyoku_cd" &
@@ -20,7 +20,7 @@ Namespace Global.jp.pelrora.LabelPrintClient.Z01I01V01.Utility
             If rows.Rows.Count = 0 Then Return False
             uketsuketenCode = rows.Rows(0)("uketsuke_kyoku_cd").ToString
             uketsuketenName = rows.Rows(0)("uketsuke_kyoku_nm").ToString
-            syukasakiCode = rows.Rows(0)("sashidashi_kyoku_nm").ToString
+            sashidashiKyokuName = rows.Rows(0)("sashidashi_kyoku_nm").ToString
             Return True
         End Function
 

@@ -60,8 +60,8 @@ Partial Public Class ItemLabelPrintProcessor
                     intOutAmt = Utility.Core.ReplaceNullValueAsLong(strcRetDT.Rows(intIdx).Item("ittai_seikyugoukei_amt"), 0)
                     intOutShouhizei = Utility.Core.ReplaceNullValueAsLong(strcRetDT.Rows(intIdx).Item("ittai_seikyushohizei_amt"), 0)
 
-                    ' The slip is printed only when the shipping label (ittai_okurijoprint_flg) is printed. Both branches
-                    ' write the same three ittai amounts.
+                    ' The slip is printed only when the shipping label (ittai_okurijoprint_flg) is
+                    ' printed. Both branches write the same three ittai amounts.
                     If strcRetDT.Rows(intIdx).Item("ittai_okurijoprint_flg") = "1" Then
 
                         'モバイル通常郵便引受票は、送り状と同内容

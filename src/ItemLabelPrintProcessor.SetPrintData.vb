@@ -83,7 +83,8 @@ Partial Public Class ItemLabelPrintProcessor
         ' 担当者 : スタッフ入力時(前回担当者値)/tanto_nm
         printrow("tanto_nm") = row("tanto_nm")
 
-        ' Every *_sign flag starts False here; SetSignValue at the end of this method sets those that apply.
+        ' Every *_sign flag starts False here. SetSignValue, at the end of this method, sets
+        ' those that apply.
         printrow("inshi_sign") = False        ' 引き受け印さん用サイン対象の品物分の場合は"□"/inshi_sign
 
         ' 取扱支店 : 取扱支店名称コード⇒支店名称マスターより取得/toriatsukai_store

@@ -261,7 +261,7 @@ Public Class LabelPrintService
                 pData.Clear()
                 newData.Clear()
                 Dim iEndPos As Integer = dataOffSet + (PrintDataCnt - carryOverCount) - m_SkipLabels
-                If dataOffSet + (PrintDataCnt - carryOverCount) - m_SkipLabels > data.Rows.Count Then
+                If iEndPos > data.Rows.Count Then
                     iEndPos = data.Rows.Count
                 End If
                 carryOverCount = 0
